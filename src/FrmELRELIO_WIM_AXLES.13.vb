@@ -159,17 +159,17 @@ Partial Public Class FrmELRELIO_WIM_AXLES
         Dim sCrDir As String = System.IO.Directory.GetCurrentDirectory()
         ' Data lives beside the current directory: for C:\Apps\WIM the folders become
         ' C:\Apps\WIM-DATA\AXLES and C:\Apps\WIM-DATA\REPORTS.
-        Dim k1 As Integer = sCrDir.LastIndexOf("\")
+        Dim k1 As Integer = sCrDir.LastIndexOf(System.IO.Path.DirectorySeparatorChar)
         Dim sDrive As String
         If k1 > 0 Then
             sDrive = sCrDir.Substring(0, k1)
         Else
             AppendErrLogFile(Me.Name, "Do_DATA_Folders", "If k1 > 0 (else)", "    k1= " & k1 & " crDir =" & sCrDir)
         End If
-        Dim sParentDir As String = sDrive & "\" & "WIM-DATA"
+        Dim sParentDir As String = System.IO.Path.Combine(sDrive, "WIM-DATA")
 
-        sLastPathAXLES = sParentDir & "\" & "AXLES"
-        sLastPathREPORTS = sParentDir & "\" & "REPORTS"
+        sLastPathAXLES = System.IO.Path.Combine(sParentDir, "AXLES")
+        sLastPathREPORTS = System.IO.Path.Combine(sParentDir, "REPORTS")
 
         If Not System.IO.Directory.Exists(sDrive) Then
             System.IO.Directory.CreateDirectory(sDrive)

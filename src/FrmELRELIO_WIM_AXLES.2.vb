@@ -17,9 +17,9 @@ Partial Public Class FrmELRELIO_WIM_AXLES
     ''' <summary>
     ''' The bound is the highest index, so this array holds 65 items, indexed 0 to 64.
     ''' </summary>
-    Dim MenuItem64(64) As MenuItem
+    Friend MenuItem64(64) As MenuItem
 
-    Dim m_ELRELIOPort As Integer = 0
+    Friend m_ELRELIOPort As Integer = 0
     Dim iAxlePointer As Integer = 0
 
 
@@ -40,7 +40,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
     ''' Takes the constant's value at construction; the path can then change per form without
     ''' touching the constant.
     ''' </summary>
-    Dim sLastPathREPORTS As String = csREPORTS
+    Friend sLastPathREPORTS As String = csREPORTS
     Dim sLastPathAXLES As String = csAXLES
     Dim cAutoCorrectionFileResult As Integer = 1
     Public gfTotalWeight As Single = 0

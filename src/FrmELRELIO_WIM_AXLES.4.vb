@@ -12,7 +12,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
         Dim iDecimalPoint As Integer
         Dim sCardWIM_subVer As String
 
-        Dim sFile As String = "..\UseSerialPortOnly.txt"
+        Dim sFile As String = System.IO.Path.Combine("..", "UseSerialPortOnly.txt")
 
         Dim s As String = Kill_L_0("000123.456")
 
@@ -156,9 +156,9 @@ Partial Public Class FrmELRELIO_WIM_AXLES
         fAppVersion = Get_ApplVersionNum()
         AppendLogFile("Activated", sShortPortName, "---")
         If iDecimalPoint >= 4 Then
-            ' The text after the 10-character "ELRELIO-WIM/V" prefix is used, for example
+            ' The text after the 13-character "ELRELIO-WIM/V" prefix is used, for example
             ' "ELRELIO-WIM/V3.1193" gives "3.1193", which becomes 3.1193.
-            sCardWIM_subVer = sCard_version.Substring(10)
+            sCardWIM_subVer = sCard_version.Substring(13)
             If IsNumeric2(sCardWIM_subVer) Then
                 fCard_version = Convert.ToSingle(sCardWIM_subVer)
             Else
@@ -176,9 +176,9 @@ Partial Public Class FrmELRELIO_WIM_AXLES
                                 "Attention!!!", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Do_End_application()
         End If
-        ' The first 11 characters are the prefix plus the mode digit. Only V3 is set up here; a
+        ' The first 14 characters are the prefix plus the mode digit. Only V3 is set up here; a
         ' mode with no Case gets no action.
-        Dim smode As String = sCard_version.Substring(0, 11)
+        Dim smode As String = sCard_version.Substring(0, 14)
         Select Case smode
             Case "ELRELIO-WIM/V1"
                 Appl_SupportsOnly_My_Mode("Fill-mode")

@@ -406,7 +406,7 @@ ReadAgain:
 
     Private Function WarningBeforeExit_old() As Boolean
         Dim myResult As DialogResult
-        myResult = MessageBox.Show(sAreUsureUwant2ExitFromLCW, "Attention!!!", MessageBoxButtons.YesNo, MessageBoxIcon.Warning, ciFilter_Max)
+        myResult = MessageBox.Show(sAreUsureUwant2ExitFromLCW, "Attention!!!", MessageBoxButtons.YesNo, MessageBoxIcon.Warning, CType(ciFilter_Max, MessageBoxDefaultButton))
         Refresh()
         If myResult = DialogResult.Yes Then Return True Else Return False
     End Function

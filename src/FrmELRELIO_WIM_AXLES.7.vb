@@ -130,7 +130,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
 
     ''' <summary>
     ''' A first character of line feed gives -10, and a Substring failure gives -1. Otherwise the
-    ''' result is 9 for an ELRELIO-WIM banner, -9 for another text starting with "L", or the
+    ''' result is 9 for an ELRELIO-WIM banner, -9 for another text starting with "E", or the
     ''' Exit_From_XXX_mode code.
     ''' </summary>
     Private Function Test_1st_Char(ByVal Card_Response As String) As Integer
@@ -170,8 +170,8 @@ Partial Public Class FrmELRELIO_WIM_AXLES
             Case "F"
                 retVal = Exit_From_XXX_mode(sCard_version.Substring(0, 9), "Fill-mode")
 
-            Case "L"  'ELRELIO-WIM
-                If sCard_version.Substring(0, 8) = "ELRELIO-WIM" Then
+            Case "E"  'ELRELIO-WIM
+                If sCard_version.Substring(0, 11) = "ELRELIO-WIM" Then
                     retVal = 9
                 Else
                     retVal = -9

@@ -12,7 +12,6 @@ Partial Public Class FrmELRELIO_WIM_AXLES
     ' aqui esta definido el nuevo startup timeout 12-09-08
 #End Region
 
-    Private Const sToChangeParameters As String = "To Change Board Parameters" + vbCrLf + "exit this application and run the Settings utility."
 
     ''' <summary>
     ''' Reads from the port in chunks of up to MAX_LOCAL_MAX characters. It returns the data once it

@@ -491,7 +491,7 @@ ReScan:
         Dim sLast_LCI_WIM_PortNumberInit As String
         Dim FileHandle As Int32
         Dim Last_ELRELIO_WIM_PortNumber_Found As Boolean
-        Const cLastPortConfig_txt As String = "..\LastPortConfig.txt"
+        Dim cLastPortConfig_txt As String = System.IO.Path.Combine("..", "LastPortConfig.txt")
 
 Open_LastPortConfig:
         If System.IO.File.Exists(cLastPortConfig_txt) = False Then
@@ -804,7 +804,7 @@ ReConnect_USB_2:
         End If
 
         FileClose(FileHandle)
-        FileOpen(FileHandle, "..\LastPortConfig.txt", OpenMode.Output)
+        FileOpen(FileHandle, System.IO.Path.Combine("..", "LastPortConfig.txt"), OpenMode.Output)
         PrintLine(FileHandle, "LastPortsConfigELRELIO-WIM")
         For i = 0 To Port_LIST.Items.Count - 1
             LastPort_Name = Convert.ToString(Port_LIST.Items(i))
@@ -1477,5 +1477,9 @@ ReConnect_USB_2:
 
     End Function
 
+
+    Private Sub btnTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        ShowAllPorts()
+    End Sub
 
 End Class

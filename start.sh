@@ -1,0 +1,17 @@
+#!/usr/bin/env bash
+# Starts the board stand-in on COM3 and the program, in the working folder run/work (or $1),
+# under Xvfb where there is no display. Further arguments go to the board stand-in.
+set -e
+top=$(cd "$(dirname "$0")" && pwd)
+work=$(mkdir -p "${1:-$top/run/work}" && cd "${1:-$top/run/work}" && pwd)
+shift || true
+dotnet build -nologo -v q "$top/src/FENMETIX.vbproj" -o "$top/run/bin"
+bash "$top/stubs/board/board.sh" --build
+if [ ! -e "$work/COM3" ]; then
+    setsid bash "$top/stubs/board/board.sh" "$work" 3 "$@" &
+    trap "kill -- -$! 2>/dev/null" EXIT
+    sleep 2
+fi
+cd "$work"
+run=(env LD_PRELOAD="$top/stubs/board/bin/modemshim.so" mono "$top/run/bin/FENMETIX.exe")
+if [ -n "$DISPLAY" ]; then "${run[@]}"; else xvfb-run -a -s "-screen 0 1280x1024x24" "${run[@]}"; fi
