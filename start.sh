@@ -3,6 +3,7 @@
 # under Xvfb where there is no display. Further arguments go to the board stand-in.
 set -e
 top=$(cd "$(dirname "$0")" && pwd)
+bash "$top/.ci/install" mono-complete xvfb xauth socat gcc openbox
 work=$(mkdir -p "${1:-$top/run/work}" && cd "${1:-$top/run/work}" && pwd)
 shift || true
 dotnet build -nologo -v q "$top/src/FENMETIX.vbproj" -o "$top/run/bin"
@@ -14,4 +15,5 @@ if [ ! -e "$work/COM3" ]; then
 fi
 cd "$work"
 run=(env LD_PRELOAD="$top/stubs/board/bin/modemshim.so" mono "$top/run/bin/FENMETIX.exe")
-if [ -n "$DISPLAY" ]; then "${run[@]}"; else xvfb-run -a -s "-screen 0 1280x1024x24" "${run[@]}"; fi
+# The forms' start-up runs when the main window is activated, which takes a window manager.
+if [ -n "$DISPLAY" ]; then "${run[@]}"; else xvfb-run -a -s "-screen 0 1280x1024x24" sh -c 'openbox & exec "$@"' sh "${run[@]}"; fi

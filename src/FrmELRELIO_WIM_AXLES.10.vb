@@ -56,7 +56,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
             PrintLine(fnum, TxtGetText.Text)
             PrintLine(fnum, s_DateEnd)
             PrintLine(fnum, s_TimeEnd)
-            PrintLine(fnum, cIMS_Signature)
+            PrintLine(fnum, cVELLENO_Signature)
 
             TW = ""
             TW += "FIIMMM"
@@ -126,7 +126,7 @@ loop1:
             Do While Not EOF(fnum)
                 line = LineInput(fnum)
                 ' The signature line ends the list; lines after it are ignored.
-                If line = cIMS_Signature Then 'the signature is reached
+                If line = cVELLENO_Signature Then 'the signature is reached
                     FileClose(fnum)
                     ' A signature as the very first line leaves the list empty, so Items(0) throws
                     ' and the catch treats the file as corrupt.
@@ -153,7 +153,7 @@ loop1:
 
             ' A file that ends before its signature, including an empty one, goes through the same
             ' corruption retry.
-            If line <> cIMS_Signature Then
+            If line <> cVELLENO_Signature Then
                 If AutoCorrectionFileTest(fnum, sFile, csCapLastPart_Is_corrupt, 2) = 1 Then
                     GoTo loop1
                 End If

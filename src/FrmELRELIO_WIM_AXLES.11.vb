@@ -124,10 +124,10 @@ Partial Public Class FrmELRELIO_WIM_AXLES
                     Me.LBLFirmName.Left = Me.DLED_TRAIN_Wgt.Left - dD
 
                     line = LineInput(file_no) '  Signature
-                    ' The last line must equal cIMS_Signature. A file cut short before it, or one
+                    ' The last line must equal cVELLENO_Signature. A file cut short before it, or one
                     ' with fewer lines, makes LineInput throw past the end and lands in the Catch,
                     ' so both cases are handled as a corrupt file.
-                    If line <> cIMS_Signature Then
+                    If line <> cVELLENO_Signature Then
                         Dim result As Integer = AutoCorrectionFileTest(file_no, sFilePath, csCapLastPart_Is_corrupt, 1)
                         If result = 1 Then Continue Do
                     Else
@@ -195,7 +195,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
             PrintLine(file_no, "RTL Correction Factor: " & CStr(1))
             PrintLine(file_no, GrVehicleType.Text & " (Train): " & RBTrain.Checked.ToString)
             PrintLine(file_no, "Firm Name:  Northwind Scales Co.")
-            PrintLine(file_no, cIMS_Signature)
+            PrintLine(file_no, cVELLENO_Signature)
             FileClose(file_no)
             ' Get Report immediately::= GetReportImmediately
             ' GetReportImmediately = 1 do report after each train , =0 not
@@ -265,7 +265,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
             PrintLine(file_no, "RTL Correction Factor: " & txt_RTL_CorrectionFactor.Text)
             PrintLine(file_no, GrVehicleType.Text & " (Train): " & RBTrain.Checked.ToString)
             PrintLine(file_no, "Firm Name: " & Me.LBLFirmName.Text)
-            PrintLine(file_no, cIMS_Signature)
+            PrintLine(file_no, cVELLENO_Signature)
             FileClose(file_no)
 
             ' Get Report immediately::= GetReportImmediately
