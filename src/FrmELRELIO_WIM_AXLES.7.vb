@@ -419,12 +419,12 @@ Partial Public Class FrmELRELIO_WIM_AXLES
         End If
     End Sub
 
-    Private Sub GrPortName_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub GrPortName_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles GrPortName.MouseMove
         Cursor_Xb = e.X
         Cursor_Yb = e.Y
     End Sub
 
-    Private Sub GrPortName_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub GrPortName_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles GrPortName.MouseLeave
         Cursor_Xb = -1
         Cursor_Yb = -1
     End Sub

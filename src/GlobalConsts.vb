@@ -21,7 +21,7 @@ Public Module GlobalConsts
     Public iBaudRateCur As Integer = 115200
     ' Index in cBaudRates of iBaudRateCur; Do_New_Baudrate moves it on.
     Public New_Baudrate_Index As Integer = 0
-    Private ReadOnly cBaudRates() As Integer = {115200, 57600, 38400, 19200, 9600}
+    Private ReadOnly cBaudRates() As Integer = {921600, 115200, 57600, 38400, 19200, 9600}
     Public sShortPortName As String = ""
     Public sShortPortNameLeftPart As String = ""
     Public sShortPortName_defined_Flag As Boolean = False
@@ -129,13 +129,14 @@ Public Module GlobalConsts
     End Function
 
     ''' <summary>
-    ''' Moves iBaudRateCur to the next lower baud rate. False when none is left; the index then
-    ''' starts again from the first rate.
+    ''' Moves iBaudRateCur to the next lower baud rate. False when none is left; the rate then
+    ''' starts again from the first one, for the next port.
     ''' </summary>
     Public Function Do_New_Baudrate(ByVal port As Integer) As Boolean
         New_Baudrate_Index = Array.IndexOf(cBaudRates, iBaudRateCur) + 1
-        If New_Baudrate_Index <= 0 Or New_Baudrate_Index >= cBaudRates.Length Then
+        If New_Baudrate_Index >= cBaudRates.Length Then
             New_Baudrate_Index = 0
+            iBaudRateCur = cBaudRates(0)
             Return False
         End If
         iBaudRateCur = cBaudRates(New_Baudrate_Index)

@@ -125,7 +125,8 @@ Namespace NineRays.Win.Widgets
                     For i As Integer = 0 To 6
                         g.FillRectangle(If(cell.Contains(ChrW(AscW("a"c) + i)), onB, offB), segs(i))
                     Next
-                    g.FillRectangle(If(cell.Contains("."), onB, offB), x + w + 1, y + 2 * h2 - t, t, t)
+                    Dim dp As Integer = Math.Max(2, d.DigitSpace - 2)
+                    g.FillRectangle(If(cell.Contains("."), onB, offB), x + w + 1, y + 2 * h2 - dp, dp, dp)
                     x += w + d.DigitSpace
                 Next
             End Using

@@ -28,6 +28,58 @@ Public Module TestUtil
         Return d
     End Function
 
+    ''' <summary>The checkout's top folder, which holds stubs/.</summary>
+    Public Function RepoRoot() As String
+        Dim d As String = Path.GetDirectoryName(GetType(BoardLink).Assembly.Location)
+        While Not Directory.Exists(Path.Combine(d, "stubs", "board"))
+            d = Path.GetDirectoryName(d.TrimEnd(Path.DirectorySeparatorChar))
+        End While
+        Return d
+    End Function
+
+    ''' <summary>
+    ''' The board stand-in (or, given a command, a program that never answers) on the link
+    ''' COM&lt;n&gt; of the working folder, in a process group of its own that Dispose ends.
+    ''' </summary>
+    Public Class BoardLink
+        Implements IDisposable
+        Private ReadOnly m_Process As Process
+
+        Public Sub New(ByVal iPort As Integer, ByVal sSettings As String, Optional ByVal sSilentCommand As String = Nothing)
+            Dim sLink As String = Path.Combine(CurDir(), "COM" & iPort)
+            Dim sArgs As String = If(sSilentCommand Is Nothing,
+                "bash " & Path.Combine(RepoRoot(), "stubs", "board", "board.sh") & " " & CurDir() & " " & iPort & " " & sSettings,
+                "socat PTY,link=" & sLink & ",raw,echo=0 SYSTEM:""" & sSilentCommand & """")
+            m_Process = Process.Start(New ProcessStartInfo("setsid", sArgs) With {.UseShellExecute = False})
+            Dim t As Integer = Environment.TickCount
+            While Not File.Exists(sLink) AndAlso Environment.TickCount - t < 30000
+                Threading.Thread.Sleep(100)
+            End While
+            Threading.Thread.Sleep(300)
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            Process.Start("kill", "-- -" & m_Process.Id).WaitForExit()
+        End Sub
+    End Class
+
+    ''' <summary>
+    ''' The forms and the port object as Main makes them, on COM&lt;n&gt; of the working folder with
+    ''' a single RS232 board (address 0, as the address check finds it).
+    ''' </summary>
+    Public Function NewStation(ByVal iPort As Integer) As FrmELRELIO_WIM_AXLES
+        m_CommPort = New COMport_DirectUSB
+        m_CommPort.sPortType = "COM"
+        iBaudRateCur = 115200
+        SerialPortAddr0_FLag = True
+        sShortPortName = "SCI port COM" & iPort
+        zast = New FrmSplash
+        F_SEL_PRT = New frmInitELRELIOPort
+        MasterForm = New FrmELRELIO_WIM_AXLES
+        MasterForm.m_ELRELIOPort = iPort
+        Return MasterForm
+    End Function
+
     ''' <summary>
     ''' Answers every message box shown while it is set up: the button whose text is Answer is
     ''' clicked, and each box's text is kept in Texts.
