@@ -3,7 +3,11 @@
 # under Xvfb where there is no display. Further arguments go to the board stand-in.
 set -e
 top=$(cd "$(dirname "$0")" && pwd)
-bash "$top/.ci/install" mono-complete xvfb xauth socat gcc openbox
+bash "$top/.ci/install" mono-complete xvfb xauth socat gcc openbox cups printer-driver-cups-pdf
+# The printer (Mono's print preview hangs with none): with no systemd here cupsd is started by hand
+# where it is not running, and the queue "PDF" made the default once.
+lpstat -r | grep -q "is running" || /usr/sbin/cupsd
+lpstat -v PDF >/dev/null 2>&1 || { lpadmin -p PDF -v cups-pdf:/ -E -m lsb/usr/cups-pdf/CUPS-PDF_opt.ppd; lpadmin -d PDF; }
 work=$(mkdir -p "${1:-$top/run/work}" && cd "${1:-$top/run/work}" && pwd)
 shift || true
 dotnet build -nologo -v q "$top/src/FENMETIX.vbproj" -o "$top/run/bin"
