@@ -451,7 +451,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
         Loop
 
         ' Get file_name 
-        pos_slash = LastPath.LastIndexOf("\")
+        pos_slash = LastPath.LastIndexOf(System.IO.Path.DirectorySeparatorChar)
         Try
             AutoFileName = LastPath.Substring(pos_slash + 1)
             LastPath = LastPath.Substring(0, pos_slash + 1)
@@ -460,7 +460,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
             Return False
         End Try
 
-        Dim sFile_LastPath_TXT As String = System.IO.Directory.GetCurrentDirectory() & "\LastPath.txt"
+        Dim sFile_LastPath_TXT As String = System.IO.Path.Combine(System.IO.Directory.GetCurrentDirectory(), "LastPath.txt")
         Dim file_no As Integer
 
         ' Save LastPath into LastPath.txt

@@ -196,12 +196,9 @@ Partial Public Class FrmELRELIO_WIM_AXLES
             cbxOperatorName.Text = GetParam_StrValueFromString(s_Line)
 
             If Not TruckFile_Flag Then
-                ' The axle counts are captured before this file's values overwrite the combos,
-                ' while the train ID and operator are captured after. Are_Parameters_changed
-                ' compares against these to decide whether to rewrite the file.
-                sLocomotiveNumberOfAxlesBeforeCorrection = cbxLocomotiveNumberOfAxles.Text
-                sNumberOfAxlesPerWagonBeforeCorrection = cbxNumberOfAxlesPerWagon.Text
-                sLastWagonNumberOfAxlesBeforeCorrection = cbxLastWagonNumberOfAxles.Text
+                ' The file's values are captured once they are in the controls.
+                ' Are_Parameters_changed compares against these to decide whether to rewrite the
+                ' file.
                 sTrainIDBeforeCorrection = txtTrainID.Text
                 sOperatorNameBeforeCorrection = cbxOperatorName.Text
 
@@ -213,10 +210,12 @@ Partial Public Class FrmELRELIO_WIM_AXLES
 
                 s_Line = LineInput(fnum_Axles_File)
                 cbxLastWagonNumberOfAxles.Text = GetParamValueFromString(s_Line)
-
-                s_Direction = LineInput(fnum_Axles_File)
+                sLocomotiveNumberOfAxlesBeforeCorrection = cbxLocomotiveNumberOfAxles.Text
+                sNumberOfAxlesPerWagonBeforeCorrection = cbxNumberOfAxlesPerWagon.Text
+                sLastWagonNumberOfAxlesBeforeCorrection = cbxLastWagonNumberOfAxles.Text
 
             End If
+            s_Direction = LineInput(fnum_Axles_File)
 
             s_Line = LineInput(fnum_Axles_File)
             s_DateStart = LineInput(fnum_Axles_File)
@@ -537,7 +536,7 @@ End133:
             Exit Sub
         End If
 
-        Dim sFilePath As String = sLastPathAXLES & MasterForm.AutoFileName
+        Dim sFilePath As String = MasterForm.AutoFileName
 
         Dim fnum As Integer
 
