@@ -148,6 +148,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
         Me.GrCurWeight.Controls.Add(Me.LbLWeight)
         Me.GrCurWeight.Controls.Add(Me.LbLA2DPoints)
         Me.GrCurWeight.Controls.Add(Me.mtrxTrainIsRunnig)
+        Me.GrCurWeight.ContextMenu = Me.ContextMenuSelectAddress
         Me.GrCurWeight.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(177, Byte))
         Me.GrCurWeight.Location = New System.Drawing.Point(8, 8)
         Me.GrCurWeight.Name = "GrCurWeight"
