@@ -1,0 +1,113 @@
+''' <summary>
+''' The RS485 multi-card port: the address scan and its window, choosing and switching cards, and
+''' the bus addressing (ActivateNewAddress, Command_n_) they rest on. The board stand-in plays the
+''' bus on COM3 of the test's working folder.
+''' </summary>
+Public Class RS485Tests
+
+    ''' <summary>Starts the board stand-in on COM3 of a new working folder with these cards.</summary>
+    Private Function StartBus(ByVal sCards As String) As Process
+        Dim sWork As String = NewWorkDir()
+        Dim sBoard As String = Path.Combine(Path.GetDirectoryName(Me.GetType().Assembly.Location), "..", "..", "..", "..", "stubs", "board", "board.sh")
+        Dim p As Process = Process.Start(New ProcessStartInfo("bash", """" & sBoard & """ """ & sWork & """ 3 --cards " & sCards) With {.UseShellExecute = False})
+        Dim t As Integer = Environment.TickCount
+        While Not File.Exists(Path.Combine(sWork, "COM3")) AndAlso Environment.TickCount - t < 20000
+            Threading.Thread.Sleep(100)
+        End While
+        Threading.Thread.Sleep(1000)
+        m_CommPort = New COMport_DirectUSB
+        iBaudRateCur = 115200
+        Return p
+    End Function
+
+    ''' <summary>A new main form on the bus's port (m_ELRELIOPort is Friend).</summary>
+    Private Function NewMainForm() As FrmELRELIO_WIM_AXLES
+        Dim frm As New FrmELRELIO_WIM_AXLES
+        frm.GetType().GetField("m_ELRELIOPort", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(frm, 3)
+        Return frm
+    End Function
+
+    Private Sub StopBus(ByVal p As Process)
+        m_CommPort.Close()
+        If Not p.HasExited Then p.Kill()
+        p.WaitForExit()
+    End Sub
+
+    <Fact>
+    Public Sub ScanListsTheCardsAndTheMenuSwitchesToAnother()
+        Dim board As Process = StartBus("1,5")
+        Try
+            MasterForm = NewMainForm()
+            F_SEL_PRT = New frmInitELRELIOPort
+            F_SEL_RS485Address = Nothing
+            zast = New FrmSplash
+            sShortPortName = "SCI port COM3"
+            iFirstRS485Address = 0
+            iAutoContinuationLimit = 0
+            Using answer As New DialogAnswerer
+                Assert.Equal(1, F_SEL_PRT.Scan_RS_485_Address())
+                Dim lstAuto As ListBox = GetPrivate(F_SEL_RS485Address, "_LstbxRS485AddressAuto")
+                Assert.Equal({"1", "5"}, lstAuto.Items.Cast(Of String)())
+                Dim grCurWeight As GroupBox = GetPrivate(MasterForm, "_GrCurWeight")
+                Dim menuItem64() As MenuItem = GetPrivate(MasterForm, "MenuItem64")
+                Assert.Equal("Current Reading (RS485 address = 1)", grCurWeight.Text)
+                Assert.Equal({"RS485->1", "RS485->5"}, grCurWeight.ContextMenu.MenuItems.Cast(Of MenuItem).Select(Function(m) m.Text))
+
+                CallPrivate(MasterForm, "SelectRS485address_Click", menuItem64(4), EventArgs.Empty)
+                Assert.Equal("Current Reading (RS485 address = 5)", grCurWeight.Text)
+                Assert.Equal("5", GetPrivate(MasterForm, "_txtRS485address").Text)
+                Assert.True(menuItem64(4).Checked)
+                Assert.False(menuItem64(0).Checked)
+                Assert.Empty(answer.Texts)
+            End Using
+        Finally
+            iAutoContinuationLimit = 10000
+            iFirstRS485Address = 0
+            StopBus(board)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ScanReplyMarksExactlyTheAddressesItNames()
+        Dim frm As New FrmRS485Address
+        iFirstRS485Address = 0
+        frm.AddressesScanning("*12*5*64*65")
+        Dim chkAddressList() As CheckBox = GetPrivate(frm, "chkAddressList")
+        Dim chkLst As CheckedListBox = GetPrivate(frm, "_ChkLstbxRS485Address")
+        Assert.Equal({4, 11, 63}, chkLst.CheckedIndices.Cast(Of Integer)())
+        Assert.Equal({5, 12, 64}, Enumerable.Range(1, 64).Where(Function(i) chkAddressList(i).BackColor = ColChecked_And_Detected))
+        Assert.Equal(3, TotalAddressNumber)
+        Assert.Equal(5, iFirstRS485Address)
+    End Sub
+
+    <Fact>
+    Public Sub ActivateNewAddressTakesOnlyACardThatAnswers()
+        Dim board As Process = StartBus("1,5")
+        Try
+            Dim frm As FrmELRELIO_WIM_AXLES = NewMainForm()
+            m_CommPort.Open(3, iBaudRateCur, 8, COMport_DirectUSB.DataParity.Parity_None, COMport_DirectUSB.DataStopBit.StopBit_1, 4096)
+            Assert.True(frm.ActivateNewAddress(5))
+            Assert.False(frm.ActivateNewAddress(3))
+        Finally
+            StopBus(board)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CommandNTellsTheActiveCardsName()
+        Dim board As Process = StartBus("1,12")
+        Try
+            Dim frm As FrmELRELIO_WIM_AXLES = NewMainForm()
+            m_CommPort.Open(3, iBaudRateCur, 8, COMport_DirectUSB.DataParity.Parity_None, COMport_DirectUSB.DataStopBit.StopBit_1, 4096)
+            Assert.Equal(0, frm.Command_n_(1))
+            Assert.Equal(1, frm.Command_n_(5))
+            Assert.True(frm.ActivateNewAddress(12))
+            Assert.Equal(2, frm.Command_n_(1))
+            m_CommPort.Close()
+            Assert.Equal(3, frm.Command_n_(1))
+        Finally
+            StopBus(board)
+        End Try
+    End Sub
+
+End Class
