@@ -40,7 +40,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
             ' then copied to the timestamped name.
             FileOpen(fnum, sFile, OpenMode.Output)
 
-            AutoFileName = sLastPathAXLES + "\Axles_" + GetAutoDateTimeMame(DT_TrainEnd) + ".txt"
+            AutoFileName = sLastPathAXLES + Path.DirectorySeparatorChar + "Axles_" + GetAutoDateTimeMame(DT_TrainEnd) + ".txt"
             ' File layout: target path, the sRawELRELIO_WIM_TRXXX_report text, caption, start
             ' date and time, axle caption, raw axle lines, end date and time, signature and a
             ' closing marker line.
@@ -66,7 +66,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
             ' This raw axle text is what Do_Report_String_3 later splits into axles.
             sWimGeneralString_N_W_S_d = TxtGetText.Text
 
-            TW1 = sLastPathAXLES + "\Axles_" + GetAutoDateTimeMame(DT_TrainEnd) + ".txt"
+            TW1 = sLastPathAXLES + Path.DirectorySeparatorChar + "Axles_" + GetAutoDateTimeMame(DT_TrainEnd) + ".txt"
             ' File.Copy does not overwrite. If a file for the same end time already exists it
             ' throws, the catch logs it, and the button, status bar and progress bar stay as they
             ' were.

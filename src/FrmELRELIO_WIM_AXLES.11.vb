@@ -378,7 +378,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
         End If
 
         If System.IO.File.Exists("LastWim_modeResults.txt") = True Then
-            DoSaveAsWithFileNameCaption("LastWim_modeResults.txt", LastPath & "\" & AutoFileName)
+            DoSaveAsWithFileNameCaption("LastWim_modeResults.txt", Path.Combine(LastPath, AutoFileName))
         Else
             MessageBox.Show("File LastWim_modeResults.txt does not exist.", "Attention!!!", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
@@ -566,8 +566,8 @@ Partial Public Class FrmELRELIO_WIM_AXLES
         Loop
 
         ' Get file_name 
-        pos_slash = LastPath.LastIndexOf("\")
-        ' On success LastPath keeps the folder with its trailing backslash, and AutoFileName keeps
+        pos_slash = LastPath.LastIndexOf(Path.DirectorySeparatorChar)
+        ' On success LastPath keeps the folder with its trailing separator, and AutoFileName keeps
         ' only the name.
         Try
             AutoFileName = LastPath.Substring(pos_slash + 1)
@@ -577,7 +577,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
             Return False
         End Try
 
-        Dim sFile_LastPath_TXT As String = System.IO.Directory.GetCurrentDirectory() & "\LastPath.txt"
+        Dim sFile_LastPath_TXT As String = Path.Combine(System.IO.Directory.GetCurrentDirectory(), "LastPath.txt")
         Dim file_no As Integer
 
         ' Save LastPath into LastPath.txt

@@ -121,9 +121,9 @@ Partial Public Class FrmELRELIO_WIM_AXLES
         Dim sData As String = ""
         Dim FileTo As Integer
         Dim FileFrom As Integer
-        ' Doubled backslashes are collapsed; this name is both opened and written as the copy's
+        ' Doubled separators are collapsed; this name is both opened and written as the copy's
         ' first line.
-        sCopyFileName = sCopyFileName.Replace("\\", "\")
+        sCopyFileName = sCopyFileName.Replace(System.IO.Path.DirectorySeparatorChar & System.IO.Path.DirectorySeparatorChar, System.IO.Path.DirectorySeparatorChar)
         Try
             If System.IO.File.Exists(sin) Then
                 Try

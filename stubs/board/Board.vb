@@ -9,7 +9,8 @@
 '   --cards <a,b,..>      RS485 bus with these card addresses (default: one RS232 board, address 1)
 '   --reg <n>=<value>     register n of every card (repeatable)
 '   --start <ms>          wait from "w" to the first axle (default 2000)
-'   --gap <ms>            wait between axles (default 300)
+'   --gap <ms>            wait between axles (default 500: the program adds an axle to its wagon weights
+'                         on the next read that finds nothing, so closer axles make them lag)
 Option Strict Off
 Imports System
 Imports System.IO
@@ -33,7 +34,7 @@ Module Board
     Private sInput As String = "0000"
     Private sTrainFile As String = ""
     Private iStartMs As Integer = 2000
-    Private iGapMs As Integer = 300
+    Private iGapMs As Integer = 500
     Private Const ciExitDelay As Integer = 400
     Private WimMode As Boolean
     Private RunId As Integer
