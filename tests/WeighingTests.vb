@@ -1,0 +1,193 @@
+Imports System.Diagnostics
+Imports System.Reflection
+Imports System.Text.RegularExpressions
+
+''' <summary>
+''' Weighing runs and their files: a train run against the board stand-in, the reports built from
+''' the axles (train, unexpected axle count, truck) and the axles file with its Save As copy.
+''' </summary>
+Public Class WeighingTests
+
+    Private Shared Sub SetField(ByVal obj As Object, ByVal name As String, ByVal value As Object)
+        obj.GetType().GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(obj, value)
+    End Sub
+
+    Private Shared Function Ctl(ByVal frm As Form, ByVal name As String) As Object
+        Return frm.Controls.Find(name, True)(0)
+    End Function
+
+    ''' <summary>The figures after "Gross:" in a report, in order.</summary>
+    Private Shared Function Gross(ByVal s As String) As String
+        Return String.Join(" ", Regex.Matches(s, "Gross:\s*([\d.]+)").Cast(Of Match)().Select(Function(m) m.Groups(1).Value))
+    End Function
+
+    ''' <summary>The main form, its axle counts (locomotive, per wagon, after wagons) and operator
+    ''' chosen as a user does, its data folders made beside the working folder.</summary>
+    Private Shared Function NewForm(ByVal ParamArray counts() As String) As FrmELRELIO_WIM_AXLES
+        Dim frm As New FrmELRELIO_WIM_AXLES
+        Dim names() As String = {"cbxLocomotiveNumberOfAxles", "cbxNumberOfAxlesPerWagon", "cbxLastWagonNumberOfAxles", "cbxOperatorName"}
+        For i As Integer = 0 To 3
+            Dim cbx As ComboBox = Ctl(frm, names(i))
+            cbx.Items.AddRange({"N/A", If(i < 3, counts(i), "Operator1")})
+            cbx.SelectedItem = If(i < 3, counts(i), "Operator1")
+        Next
+        Ctl(frm, "ChkGetReportImmediately").Checked = True
+        CallPrivate(frm, "Do_DATA_Folders")
+        Return frm
+    End Function
+
+    <Fact>
+    Public Sub TrainRunGivesCorrectedWagonWeightsAxlesFileAndReport()
+        Dim work As String = NewWorkDir()
+        ' weight, speed, distance; 2 locomotive axles, 2 wagons of 2, 2 end axles
+        File.WriteAllLines("train.txt", {"4000 10 0", "4100 10 2500", "3000 30 6000", "3010 30 2500",
+                                         "2000 20 6000", "2020 20 2500", "1000 40 6000", "1003 40 2500"})
+        Dim top As String = Path.GetFullPath(Path.Combine(Path.GetDirectoryName(Me.GetType().Assembly.Location), "..", "..", "..", ".."))
+        ' Register 5 = 12: resolution 5 kg.
+        Dim board As Process = Process.Start("bash", top & "/stubs/board/board.sh " & work & " 3 --train " & Path.Combine(work, "train.txt") & " --reg 5=12")
+        Try
+            For i As Integer = 1 To 100
+                If File.Exists("COM3") Then Exit For
+                Threading.Thread.Sleep(100)
+            Next
+            Dim frm As FrmELRELIO_WIM_AXLES = NewForm("2", "2", "2")
+            MasterForm = frm
+            ErrorHiControl = Ctl(frm, "LBLWork") : ErrorLoControl = ErrorHiControl
+            SetField(frm, "m_ELRELIOPort", 3)
+            m_CommPort = New COMport_DirectUSB
+            m_CommPort.Open(3, iBaudRateCur, 8, COMport_DirectUSB.DataParity.Parity_None, COMport_DirectUSB.DataStopBit.StopBit_1, 4096)
+            ' Wait until the board answers, then drop the answers to the asks while it started.
+            For i As Integer = 1 To 30
+                m_CommPort.Write("V")
+                Try
+                    If m_CommPort.Read(19) = 19 Then Exit For
+                Catch ex As Exception ' Read Error: Timeout error
+                End Try
+            Next
+            Threading.Thread.Sleep(300)
+            m_CommPort.ClearInputBuffer()
+            CallPrivate(frm, "Read_Wim_Parameters")
+            CallPrivate(frm, "Read_FILL_Parameters")
+            ' Direction factor 1.1 (right to left), speed 30 km/h weighs 1.2 in the table.
+            Ctl(frm, "txt_RTL_CorrectionFactor").Text = "1.1"
+            Ctl(frm, "RB_RightToLeft").Checked = True
+            CallPrivate(frm, "Show_DirectionFactor")
+            CFT_fSpeed_CorFacTab = {0, 10, 20, 30, 40, 50}
+            CFT_fCorrFact_CorFacTab = {0, 1, 1, 1.2, 1, 1}
+            Flag_ChkActivate = True
+            Ctl(frm, "txtAutoStop").Text = "1"
+            SetField(frm, "Activated_form_Flag", True)
+            frm.Show()
+
+            ' The user clicks Start once it is enabled; the loop is left once the run has stopped itself.
+            Dim btnStart As Button = Ctl(frm, "btnStartEnd_Train")
+            Dim bClicked As Boolean
+            Dim t0 As Date = Now
+            Dim tmr As New Timer With {.Interval = 300, .Enabled = True}
+            AddHandler tmr.Tick, Sub()
+                                     tmr.Enabled = False
+                                     If Not bClicked Then
+                                         If btnStart.Enabled Then bClicked = True : btnStart.PerformClick()
+                                     ElseIf Not Start_Train_Flag OrElse (Now - t0).TotalSeconds > 40 Then
+                                         SetField(frm, "A2D_WGT_Flag", False)
+                                         Start_Train_Flag = False
+                                         Return
+                                     End If
+                                     tmr.Enabled = True
+                                 End Sub
+            Using answer As New DialogAnswerer
+                CallPrivate(frm, "do_A2D_WGT")
+                Assert.Empty(answer.Texts)
+            End Using
+
+            ' 4000*1.1 = 4400, 3010*1.1*1.2 = 3973.2 -> 3975, 2020*1.1 = 2222 -> 2220, 1003*1.1 = 1103.3 -> 1105
+            Dim sFile As String = Directory.GetFiles(Path.Combine(work, "..", "WIM-DATA", "AXLES"), "Axles_*.txt").Single()
+            Assert.Equal("4400 4510 3960 3975 2200 2220 1100 1105",
+                         String.Join(" ", Regex.Matches(File.ReadAllText(sFile), "#\d+ (\d+)").Cast(Of Match)().Select(Function(m) m.Groups(1).Value)))
+            Assert.Equal("Last RAW ELRELIO-WIM-TRAIN REPORT was saved to " & Path.GetFullPath(sFile), Ctl(frm, "StatusBarTrain").Text)
+
+            ' Locomotive, wagons 1 and 2, end of train; average speed 25 km/h.
+            Dim sReport As String = Ctl(GetPrivate(frm, "FrmPrint_Report"), "txtResults").Text
+            Assert.Equal("8910 7935 4420 2205", Gross(sReport))
+            Assert.Contains("Average train speed: 25.00 km/h", sReport)
+            ' The same from the saved axles, as a report from a file makes it.
+            CallPrivate(frm, "Do_Report_String_3")
+            Assert.Equal("8910 7935 4420 2205", Gross(GetPrivate(frm, "TxtResults_Text")))
+        Finally
+            board.Kill()
+            Flag_ChkActivate = False
+            If m_CommPort IsNot Nothing Then m_CommPort.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AxleCountThatDoesNotFitGivesUnexpectedAxlesReport()
+        NewWorkDir()
+        Dim frm As FrmELRELIO_WIM_AXLES = NewForm("4", "4", "4")
+        Using answer As New DialogAnswerer
+            ' 14 axles leave 6 for wagons of 4; 9 axles leave 1.
+            For Each n As Integer In {14, 9}
+                SetField(frm, "sWimGeneralString_N_W_S_d", String.Concat(Enumerable.Range(1, n).Select(Function(i) "#" & i & " 1000 20 0" & vbCrLf)))
+                CallPrivate(frm, "Do_Report_String_3")
+                Dim s As String = GetPrivate(frm, "TxtResults_Text")
+                Assert.StartsWith("*****  ERROR  *****" & vbCrLf & "Unexpected no. of axles.", s)
+                Assert.Contains("#" & n & " 1000 20 0", s)
+                Assert.DoesNotContain("Gross", s)
+            Next
+            Assert.Equal(2, answer.Texts.Where(Function(t) t.StartsWith("Unexpected no. of axles.")).Count())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TruckReportGivesTotalWeightAndAverageSpeed()
+        NewWorkDir()
+        Dim frm As FrmELRELIO_WIM_AXLES = NewForm("4", "4", "4")
+        MasterForm = frm
+        Ctl(frm, "RBTruck").Checked = True
+        SetField(frm, "gsCurResolutionFormat", "0.00")
+        ' The axle lines as the run collects them; each read that finds nothing takes one in.
+        SetField(frm, "TotalString", "#1 5000 20 0" & vbCrLf & "#2 7005 25 3000" & vbCrLf & "#3 6500 30 1500" & vbCrLf)
+        For i As Integer = 1 To 3
+            CallPrivate(frm, "Do_STRU_axleRT_from_AxleStringNew")
+        Next
+        CallPrivate(frm, "Do_Report_String")
+        Dim frmReport As Form = GetPrivate(frm, "FrmPrint_Report")
+        Dim s As String = Ctl(frmReport, "txtResults").Text
+        frmReport.Close()
+        Assert.Contains("TRUCK REPORT", s)
+        Assert.Contains("Total Weight:  18505.00", s)
+        Assert.Contains("Average speed:    25.00 km/h", s)
+        Assert.DoesNotContain("Gross", s)
+    End Sub
+
+    <Fact>
+    Public Sub AxlesFileIsReadBackAndSaveAsCopyStartsWithItsName()
+        NewWorkDir()
+        Dim frm As FrmELRELIO_WIM_AXLES = NewForm("4", "2", "6")
+        Ctl(frm, "txtTrainID").Text = "T-77"
+        Dim sAxles As String = "#1 4400 10 0" & vbCrLf & "#2 4510 10 2500" & vbCrLf
+        Ctl(frm, "TxtGetText").Text = sAxles
+        CallPrivate(frm, "SaveToFileLastWim_mode_string")
+        Dim sFile As String = GetPrivate(frm, "AutoFileName")
+        Dim sDir As String = Path.GetDirectoryName(sFile)
+        Assert.Equal("AXLES", Path.GetFileName(sDir))
+        Assert.Equal(sFile, File.ReadAllLines(sFile)(0))
+
+        ' Save As: the copy's first line is its own name (a doubled separator collapsed).
+        CallPrivate(frm, "DoSaveAsWithFileNameCaption", "LastWim_modeResults.txt", sDir & "//Axles_Copy.txt")
+        Dim sCopy As String = Path.Combine(sDir, "Axles_Copy.txt")
+        Assert.Equal(sCopy, File.ReadAllLines(sCopy)(0))
+        Assert.Equal(File.ReadAllLines(sFile).Skip(1), File.ReadAllLines(sCopy).Skip(1))
+
+        ' Read back over other values on the form: the axle lines and the file's parameters.
+        For Each name In {"cbxLocomotiveNumberOfAxles", "cbxNumberOfAxlesPerWagon", "cbxLastWagonNumberOfAxles"}
+            Ctl(frm, name).SelectedItem = "N/A"
+        Next
+        Ctl(frm, "txtTrainID").Text = ""
+        Assert.Equal(sAxles, CallPrivate(frm, "GetGenWimStringFrom_Axles_File", sCopy))
+        Assert.Equal({"4", "2", "6", "T-77"}, {Ctl(frm, "cbxLocomotiveNumberOfAxles").Text, Ctl(frm, "cbxNumberOfAxlesPerWagon").Text,
+                                                Ctl(frm, "cbxLastWagonNumberOfAxles").Text, Ctl(frm, "txtTrainID").Text})
+        Assert.False(GetPrivate(frm, "TruckFile_Flag"))
+    End Sub
+
+End Class
