@@ -16,6 +16,8 @@ Partial Public Class FrmELRELIO_WIM_AXLES
 
         Dim s As String = Kill_L_0("000123.456")
 
+        Application_Counter_Test()
+
         ' OpenMode.Output overwrites the file, so the log holds only the latest start: its file
         ' name, date, time and Application_Counter.
         iFnumLog = FreeFile()
@@ -239,8 +241,6 @@ Partial Public Class FrmELRELIO_WIM_AXLES
         AppendLogFile("Activated", "Do_AutoZeroInterFace", "---")
         Do_DATA_Folders()
         ReadStart_by_InputPARAM_fromFile()
-
-        Application_Counter_Test()
 
         '----------------------------------------
         Load_CorrFactorTable_File()
