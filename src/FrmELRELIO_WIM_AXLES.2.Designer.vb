@@ -434,6 +434,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
         'GrDirection
         '
         Me.GrDirection.BackColor = System.Drawing.SystemColors.Control
+        Me.GrDirection.ContextMenu = Me.CtMenuCorrFactorTable
         Me.GrDirection.Controls.Add(Me.txt_LTR_CorrectionFactor)
         Me.GrDirection.Controls.Add(Me.txt_RTL_CorrectionFactor)
         Me.GrDirection.Controls.Add(Me.RB_LeftToRight)
