@@ -6,6 +6,8 @@ top=$(cd "$(dirname "$0")" && pwd)
 bash "$top/.ci/install" mono-complete xvfb xauth socat gcc openbox
 work=$(mkdir -p "${1:-$top/run/work}" && cd "${1:-$top/run/work}" && pwd)
 shift || true
+# The settings library viewer (Ctrl+X) reads the Library folder beside the working folder.
+[ -e "$work/../Library" ] || cp -r "$top/Library" "$work/.."
 dotnet build -nologo -v q "$top/src/FENMETIX.vbproj" -o "$top/run/bin"
 bash "$top/stubs/board/board.sh" --build
 if [ ! -e "$work/COM3" ]; then

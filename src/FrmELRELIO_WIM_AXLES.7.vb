@@ -412,6 +412,8 @@ Partial Public Class FrmELRELIO_WIM_AXLES
                     Control_B = Not Control_B
                 End If
             ElseIf e.KeyCode = Keys.X Then
+                Dim F_Lib_Settings As New Lib_Settings
+                F_Lib_Settings.Show()
             ElseIf e.KeyCode = Keys.F Then
                 ShowHideBoardParameters()
             Else : End If

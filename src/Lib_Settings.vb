@@ -22,8 +22,8 @@ Public Class Lib_Settings
             Flnm = Directory.GetFiles(GlobalConsts.Full_Library_Dir_name, "*.Lbr")
             For Each s In Flnm
                 ' Only the file name is shown. The selection handler rebuilds the full path with
-                ' the same directory and backslash, so both places must stay in step.
-                Lst_bx_LibraryFiles.Items.Add(s.Replace(GlobalConsts.Full_Library_Dir_name & "\", ""))
+                ' the same directory and separator, so both places must stay in step.
+                Lst_bx_LibraryFiles.Items.Add(s.Replace(GlobalConsts.Full_Library_Dir_name & Path.DirectorySeparatorChar, ""))
             Next
             GrBoxLibraryParameters.Visible = False
         Catch ex As Exception
@@ -183,7 +183,7 @@ Public Class Lib_Settings
             If (CurSelectedIndex < 0) Then Exit Sub
 
             Dim Filepath As String
-            Filepath = GlobalConsts.Full_Library_Dir_name + "\" + Lst_bx_LibraryFiles.SelectedItem.ToString
+            Filepath = GlobalConsts.Full_Library_Dir_name + Path.DirectorySeparatorChar + Lst_bx_LibraryFiles.SelectedItem.ToString
 
             ' Closing the number FreeFile just returned makes sure the number is unused before it
             ' is opened.
