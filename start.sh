@@ -10,6 +10,8 @@ lpstat -r | grep -q "is running" || /usr/sbin/cupsd
 lpstat -v PDF >/dev/null 2>&1 || { lpadmin -p PDF -v cups-pdf:/ -E -m lsb/usr/cups-pdf/CUPS-PDF_opt.ppd; lpadmin -d PDF; }
 work=$(mkdir -p "${1:-$top/run/work}" && cd "${1:-$top/run/work}" && pwd)
 shift || true
+# The settings library viewer (Ctrl+X) reads the Library folder beside the working folder.
+[ -e "$work/../Library" ] || cp -r "$top/Library" "$work/.."
 dotnet build -nologo -v q "$top/src/FENMETIX.vbproj" -o "$top/run/bin"
 bash "$top/stubs/board/board.sh" --build
 if [ ! -e "$work/COM3" ]; then
