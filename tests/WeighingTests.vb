@@ -103,7 +103,7 @@ Public Class WeighingTests
             ' 4000*1.1 = 4400, 3010*1.1*1.2 = 3973.2 -> 3975, 2020*1.1 = 2222 -> 2220, 1003*1.1 = 1103.3 -> 1105
             Dim sFile As String = Directory.GetFiles(Path.Combine(work, "..", "WIM-DATA", "AXLES"), "Axles_*.txt").Single()
             Assert.Equal("4400 4510 3960 3975 2200 2220 1100 1105",
-                         String.Join(" ", Regex.Matches(File.ReadAllText(sFile), "#\d+ (\d+)").Cast(Of Match)().Select(Function(m) m.Groups(1).Value)))
+                         String.Join(" ", Regex.Matches(File.ReadAllText(sFile), "#\d+ +(\d+)").Cast(Of Match)().Select(Function(m) m.Groups(1).Value)))
             Assert.Equal("Last RAW ELRELIO-WIM-TRAIN REPORT was saved to " & Path.GetFullPath(sFile), Ctl(frm, "StatusBarTrain").Text)
 
             ' Locomotive, wagons 1 and 2, end of train; average speed 25 km/h.

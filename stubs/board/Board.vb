@@ -245,7 +245,9 @@ Module Board
                 If id <> RunId Then Exit Sub
                 n += 1
                 fSum += w
-                Say("#" & n & " " & f(0) & " " & f(1) & " " & f(2) & vbCrLf)
+                ' The weight right-aligned in a field of 10, so that the program can put the
+                ' corrected weight in its place and keep the line's width.
+                Say("#" & n & " " & f(0).PadLeft(10) & " " & f(1) & " " & f(2) & vbCrLf)
             End SyncLock
             Thread.Sleep(iGapMs)
         Next
