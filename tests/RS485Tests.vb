@@ -5,43 +5,21 @@
 ''' </summary>
 Public Class RS485Tests
 
-    ''' <summary>Starts the board stand-in on COM3 of a new working folder with these cards.</summary>
-    Private Function StartBus(ByVal sCards As String) As Process
-        Dim sWork As String = NewWorkDir()
-        Dim sBoard As String = Path.Combine(Path.GetDirectoryName(Me.GetType().Assembly.Location), "..", "..", "..", "..", "stubs", "board", "board.sh")
-        Dim p As Process = Process.Start(New ProcessStartInfo("bash", """" & sBoard & """ """ & sWork & """ 3 --cards " & sCards) With {.UseShellExecute = False})
-        Dim t As Integer = Environment.TickCount
-        While Not File.Exists(Path.Combine(sWork, "COM3")) AndAlso Environment.TickCount - t < 20000
-            Threading.Thread.Sleep(100)
-        End While
-        Threading.Thread.Sleep(1000)
-        m_CommPort = New COMport_DirectUSB
-        iBaudRateCur = 115200
-        Return p
+    ''' <summary>The board stand-in on COM3 of a new working folder with these cards, and the
+    ''' forms and port object on it.</summary>
+    Private Function StartBus(ByVal sCards As String) As BoardLink
+        NewWorkDir()
+        Dim board As New BoardLink(3, "--cards " & sCards)
+        NewStation(3)
+        SerialPortAddr0_FLag = False
+        Return board
     End Function
-
-    ''' <summary>A new main form on the bus's port (m_ELRELIOPort is Friend).</summary>
-    Private Function NewMainForm() As FrmELRELIO_WIM_AXLES
-        Dim frm As New FrmELRELIO_WIM_AXLES
-        frm.GetType().GetField("m_ELRELIOPort", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(frm, 3)
-        Return frm
-    End Function
-
-    Private Sub StopBus(ByVal p As Process)
-        m_CommPort.Close()
-        If Not p.HasExited Then p.Kill()
-        p.WaitForExit()
-    End Sub
 
     <Fact>
     Public Sub ScanListsTheCardsAndTheMenuSwitchesToAnother()
-        Dim board As Process = StartBus("1,5")
+        Dim board As BoardLink = StartBus("1,5")
         Try
-            MasterForm = NewMainForm()
-            F_SEL_PRT = New frmInitELRELIOPort
             F_SEL_RS485Address = Nothing
-            zast = New FrmSplash
-            sShortPortName = "SCI port COM3"
             iFirstRS485Address = 0
             iAutoContinuationLimit = 0
             Using answer As New DialogAnswerer
@@ -63,7 +41,8 @@ Public Class RS485Tests
         Finally
             iAutoContinuationLimit = 10000
             iFirstRS485Address = 0
-            StopBus(board)
+            m_CommPort.Close()
+            board.Dispose()
         End Try
     End Sub
 
@@ -82,22 +61,23 @@ Public Class RS485Tests
 
     <Fact>
     Public Sub ActivateNewAddressTakesOnlyACardThatAnswers()
-        Dim board As Process = StartBus("1,5")
+        Dim board As BoardLink = StartBus("1,5")
         Try
-            Dim frm As FrmELRELIO_WIM_AXLES = NewMainForm()
+            Dim frm As FrmELRELIO_WIM_AXLES = MasterForm
             m_CommPort.Open(3, iBaudRateCur, 8, COMport_DirectUSB.DataParity.Parity_None, COMport_DirectUSB.DataStopBit.StopBit_1, 4096)
             Assert.True(frm.ActivateNewAddress(5))
             Assert.False(frm.ActivateNewAddress(3))
         Finally
-            StopBus(board)
+            m_CommPort.Close()
+            board.Dispose()
         End Try
     End Sub
 
     <Fact>
     Public Sub CommandNTellsTheActiveCardsName()
-        Dim board As Process = StartBus("1,12")
+        Dim board As BoardLink = StartBus("1,12")
         Try
-            Dim frm As FrmELRELIO_WIM_AXLES = NewMainForm()
+            Dim frm As FrmELRELIO_WIM_AXLES = MasterForm
             m_CommPort.Open(3, iBaudRateCur, 8, COMport_DirectUSB.DataParity.Parity_None, COMport_DirectUSB.DataStopBit.StopBit_1, 4096)
             Assert.Equal(0, frm.Command_n_(1))
             Assert.Equal(1, frm.Command_n_(5))
@@ -106,7 +86,8 @@ Public Class RS485Tests
             m_CommPort.Close()
             Assert.Equal(3, frm.Command_n_(1))
         Finally
-            StopBus(board)
+            m_CommPort.Close()
+            board.Dispose()
         End Try
     End Sub
 

@@ -42,14 +42,9 @@ Public Class WeighingTests
         ' weight, speed, distance; 2 locomotive axles, 2 wagons of 2, 2 end axles
         File.WriteAllLines("train.txt", {"4000 10 0", "4100 10 2500", "3000 30 6000", "3010 30 2500",
                                          "2000 20 6000", "2020 20 2500", "1000 40 6000", "1003 40 2500"})
-        Dim top As String = Path.GetFullPath(Path.Combine(Path.GetDirectoryName(Me.GetType().Assembly.Location), "..", "..", "..", ".."))
         ' Register 5 = 12: resolution 5 kg.
-        Dim board As Process = Process.Start("bash", top & "/stubs/board/board.sh " & work & " 3 --train " & Path.Combine(work, "train.txt") & " --reg 5=12")
+        Dim board As New BoardLink(3, "--train " & Path.Combine(work, "train.txt") & " --reg 5=12")
         Try
-            For i As Integer = 1 To 100
-                If File.Exists("COM3") Then Exit For
-                Threading.Thread.Sleep(100)
-            Next
             Dim frm As FrmELRELIO_WIM_AXLES = NewForm("2", "2", "2")
             MasterForm = frm
             ErrorHiControl = Ctl(frm, "LBLWork") : ErrorLoControl = ErrorHiControl
@@ -114,7 +109,7 @@ Public Class WeighingTests
             CallPrivate(frm, "Do_Report_String_3")
             Assert.Equal("8910 7935 4420 2205", Gross(GetPrivate(frm, "TxtResults_Text")))
         Finally
-            board.Kill()
+            board.Dispose()
             Flag_ChkActivate = False
             If m_CommPort IsNot Nothing Then m_CommPort.Close()
         End Try
