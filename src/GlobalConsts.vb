@@ -1,6 +1,5 @@
 Imports System.IO
 Imports System.Globalization
-Imports System.Text
 
 ''' <summary>
 ''' Shared state and helpers of the application: the forms and the port object created by Main,
