@@ -536,9 +536,10 @@ loop1:
         Dim sMeaseureT As String
 
         Dim sFormat As String
-        ' Static, so the running sum survives between calls; it is zeroed only when the locomotive
-        ' or a wagon completes.
+        ' Static, so the running sum survives between calls; it is zeroed on a run's first axle and
+        ' when the locomotive or a wagon completes.
         Static fWagonWgt As Single
+        If Index = 1 Then fWagonWgt = 0
 
         Dim sWgnPrmtrs As String
 

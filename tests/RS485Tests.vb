@@ -6,11 +6,16 @@
 Public Class RS485Tests
 
     ''' <summary>The board stand-in on COM3 of a new working folder with these cards, and the
-    ''' forms and port object on it.</summary>
+    ''' forms and port object on it; the board is ended when the forms cannot be made.</summary>
     Private Function StartBus(ByVal sCards As String) As BoardLink
         NewWorkDir()
         Dim board As New BoardLink(3, "--cards " & sCards)
-        NewStation(3)
+        Try
+            NewStation(3)
+        Catch
+            board.Dispose()
+            Throw
+        End Try
         SerialPortAddr0_FLag = False
         Return board
     End Function

@@ -39,13 +39,13 @@ Public Class WeighingTests
     <Fact>
     Public Sub TrainRunGivesCorrectedWagonWeightsAxlesFileAndReport()
         Dim work As String = NewWorkDir()
-        ' weight, speed, distance; 2 locomotive axles, 2 wagons of 2, 2 end axles
+        ' weight, speed, distance; 3 locomotive axles, a wagon of 3, 2 end axles
         File.WriteAllLines("train.txt", {"4000 10 0", "4100 10 2500", "3000 30 6000", "3010 30 2500",
                                          "2000 20 6000", "2020 20 2500", "1000 40 6000", "1003 40 2500"})
         ' Register 5 = 12: resolution 5 kg.
         Dim board As New BoardLink(3, "--train " & Path.Combine(work, "train.txt") & " --reg 5=12")
         Try
-            Dim frm As FrmELRELIO_WIM_AXLES = NewForm("2", "2", "2")
+            Dim frm As FrmELRELIO_WIM_AXLES = NewForm("3", "3", "2")
             MasterForm = frm
             ErrorHiControl = Ctl(frm, "LBLWork") : ErrorLoControl = ErrorHiControl
             SetField(frm, "m_ELRELIOPort", 3)
@@ -74,40 +74,43 @@ Public Class WeighingTests
             SetField(frm, "Activated_form_Flag", True)
             frm.Show()
 
-            ' The user clicks Start once it is enabled; the loop is left once the run has stopped itself.
-            Dim btnStart As Button = Ctl(frm, "btnStartEnd_Train")
-            Dim bClicked As Boolean
-            Dim t0 As Date = Now
-            Dim tmr As New Timer With {.Interval = 300, .Enabled = True}
-            AddHandler tmr.Tick, Sub()
-                                     tmr.Enabled = False
-                                     If Not bClicked Then
-                                         If btnStart.Enabled Then bClicked = True : btnStart.PerformClick()
-                                     ElseIf Not Start_Train_Flag OrElse (Now - t0).TotalSeconds > 40 Then
-                                         SetField(frm, "A2D_WGT_Flag", False)
-                                         Start_Train_Flag = False
-                                         Return
-                                     End If
-                                     tmr.Enabled = True
-                                 End Sub
-            Using answer As New DialogAnswerer
-                CallPrivate(frm, "do_A2D_WGT")
-                Assert.Empty(answer.Texts)
-            End Using
+            ' Two runs of the same train in a row on the same form.
+            For iRun As Integer = 1 To 2
+                ' The user clicks Start once it is enabled; the loop is left once the run has stopped itself.
+                Dim btnStart As Button = Ctl(frm, "btnStartEnd_Train")
+                Dim bClicked As Boolean = False
+                Dim t0 As Date = Now
+                Dim tmr As New Timer With {.Interval = 300, .Enabled = True}
+                AddHandler tmr.Tick, Sub()
+                                         tmr.Enabled = False
+                                         If Not bClicked Then
+                                             If btnStart.Enabled Then bClicked = True : btnStart.PerformClick()
+                                         ElseIf Not Start_Train_Flag OrElse (Now - t0).TotalSeconds > 40 Then
+                                             SetField(frm, "A2D_WGT_Flag", False)
+                                             Start_Train_Flag = False
+                                             Return
+                                         End If
+                                         tmr.Enabled = True
+                                     End Sub
+                Using answer As New DialogAnswerer
+                    CallPrivate(frm, "do_A2D_WGT")
+                    Assert.Empty(answer.Texts)
+                End Using
 
-            ' 4000*1.1 = 4400, 3010*1.1*1.2 = 3973.2 -> 3975, 2020*1.1 = 2222 -> 2220, 1003*1.1 = 1103.3 -> 1105
-            Dim sFile As String = Directory.GetFiles(Path.Combine(work, "..", "WIM-DATA", "AXLES"), "Axles_*.txt").Single()
-            Assert.Equal("4400 4510 3960 3975 2200 2220 1100 1105",
-                         String.Join(" ", Regex.Matches(File.ReadAllText(sFile), "#\d+ +(\d+)").Cast(Of Match)().Select(Function(m) m.Groups(1).Value)))
-            Assert.Equal("Last RAW ELRELIO-WIM-TRAIN REPORT was saved to " & Path.GetFullPath(sFile), Ctl(frm, "StatusBarTrain").Text)
+                ' 4000*1.1 = 4400, 3010*1.1*1.2 = 3973.2 -> 3975, 2020*1.1 = 2222 -> 2220, 1003*1.1 = 1103.3 -> 1105
+                Dim sFile As String = Directory.GetFiles(Path.Combine(work, "..", "WIM-DATA", "AXLES"), "Axles_*.txt").OrderBy(Function(f) File.GetLastWriteTime(f)).Last()
+                Assert.Equal("4400 4510 3960 3975 2200 2220 1100 1105",
+                             String.Join(" ", Regex.Matches(File.ReadAllText(sFile), "#\d+ +(\d+)").Cast(Of Match)().Select(Function(m) m.Groups(1).Value)))
+                Assert.Equal("Last RAW ELRELIO-WIM-TRAIN REPORT was saved to " & Path.GetFullPath(sFile), Ctl(frm, "StatusBarTrain").Text)
 
-            ' Locomotive, wagons 1 and 2, end of train; average speed 25 km/h.
-            Dim sReport As String = Ctl(GetPrivate(frm, "FrmPrint_Report"), "txtResults").Text
-            Assert.Equal("8910 7935 4420 2205", Gross(sReport))
-            Assert.Contains("Average train speed: 25.00 km/h", sReport)
+                ' Locomotive, wagon 1, end of train (fewer axles than a wagon); average speed 25 km/h.
+                Dim sReport As String = Ctl(GetPrivate(frm, "FrmPrint_Report"), "txtResults").Text
+                Assert.Equal("12870 8395 2205", Gross(sReport))
+                Assert.Contains("Average train speed: 25.00 km/h", sReport)
+            Next
             ' The same from the saved axles, as a report from a file makes it.
             CallPrivate(frm, "Do_Report_String_3")
-            Assert.Equal("8910 7935 4420 2205", Gross(GetPrivate(frm, "TxtResults_Text")))
+            Assert.Equal("12870 8395 2205", Gross(GetPrivate(frm, "TxtResults_Text")))
         Finally
             board.Dispose()
             Flag_ChkActivate = False
