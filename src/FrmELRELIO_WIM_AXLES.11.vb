@@ -200,6 +200,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
             ' Get Report immediately::= GetReportImmediately
             ' GetReportImmediately = 1 do report after each train , =0 not
         Catch ex As Exception
+            FileClose(file_no)
             AppendLogFile("Do_Default_LastTrainParameters()", "ex", ex.Message)
         End Try
 
@@ -271,6 +272,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
             ' Get Report immediately::= GetReportImmediately
             ' GetReportImmediately = 1 do report after each train , =0 not
         Catch ex As Exception
+            FileClose(file_no)
             AppendLogFile("SaveToFile_LastTrainParameters()", "ex", ex.Message)
         End Try
 

@@ -207,8 +207,12 @@ Public Class Lib_Settings
                 Case "The process cannot acce"
 
                     FileClose(F_Handle)
+                    GrBoxLibraryParameters.Visible = False
+                    MessageBox.Show(ex.Message, Me.Text)
 
                 Case Else
+                    GrBoxLibraryParameters.Visible = False
+                    MessageBox.Show(ex.Message, Me.Text)
             End Select
         End Try
 
@@ -277,7 +281,7 @@ Public Class Lib_Settings
         End If
 
         ' CBool accepts "True", "False" or a number. Other text throws, and the selection
-        ' handler's Catch absorbs it.
+        ' handler's Catch hides the parameters and shows the error.
         ChkAutoCorrection.Checked = CBool(resString3)
 
         ChkAutoTare.Checked = CBool(resString1)

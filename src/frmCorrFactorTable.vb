@@ -306,7 +306,9 @@ Public Class frmCorrFactorTable
             LbLErrMessage.Text = ""
 
             If IsNumeric2(txtStr) = True Then
-                fVal = CSng(txtStr)
+                ' CDbl: a value beyond the Single range becomes infinite and fails the range check
+                ' below instead of throwing.
+                fVal = CDbl(txtStr)
                 If fVal <= fMaxValue And fMinValue <= fVal Then
 
                     If fVal <> fOldValue Then
@@ -363,7 +365,9 @@ Public Class frmCorrFactorTable
         b = 0
         LbLErrMessage.Text = ""
         For i = 1 To 5
-            txt_ArrSpeed(i).BackColor = Color.White
+            ' An edited box keeps its highlight, so Are_data_changed still counts it after a
+            ' failed check.
+            If Not txt_ArrSpeed(i).BackColor.Equals(ChangeDataColor) Then txt_ArrSpeed(i).BackColor = Color.White
             txt_ArrSpeed(i).ForeColor = Color.Black
         Next i
 

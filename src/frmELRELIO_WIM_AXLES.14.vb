@@ -226,8 +226,9 @@ SaveCheckSum:
                 If Cannot_access_the_file(ex.Message) Then GoTo SaveCheckSum                  '2nd perform of the copy of the line
                 Do_End_application()
             Else
-                'STEP 7 - There is A different reason for this error
-                GoTo SaveCheckSum                  '2nd perform of the copy of the line
+                'STEP 7 - There is A different reason for this error, e.g. access denied: ask as well
+                If Cannot_access_the_file(ex.Message) Then GoTo SaveCheckSum                  '2nd perform of the copy of the line
+                Do_End_application()
             End If
         End Try
 

@@ -47,6 +47,17 @@ Public Class StartRulesTests
             Assert.Contains("Correction Factors table is corrupt", answer.AllText())
             Assert.Equal(1.0F, CFT_fCorrFact_CorFacTab(2))
             Assert.Equal("10 1.000", File.ReadAllLines("CorrectionFactorTable.txt")(4))
+
+            ' A folder in the table's place cannot be written, even by root: the restore asks
+            ' before it retries. The folder goes a second later, so a retry then succeeds.
+            File.Delete("CorrectionFactorTable.txt")
+            Dim sDir As String = Directory.CreateDirectory("CorrectionFactorTable.txt").FullName
+            Dim t As Threading.Tasks.Task = Threading.Tasks.Task.Delay(1000).ContinueWith(Sub(x) Directory.Delete(sDir))
+            answer.Answer = "Yes"
+            frm.Load_CorrFactorTable_File()
+            t.Wait()
+            Assert.Contains("Click 'Yes' to retry", answer.AllText())
+            Assert.Equal("10 1.000", File.ReadAllLines("CorrectionFactorTable.txt")(4))
         End Using
     End Sub
 
