@@ -36,8 +36,9 @@ ReadAgain:
             Exit Sub
         End If
         J = sResponse.Length
-        ' The board must echo the command number first; any other reply is retried.
-        If sResponse.Substring(0, MSec) = tmpCom Then
+        ' The board must echo the command number first and end the value with a CR; any other
+        ' reply, e.g. an empty or partial one after a timeout, is retried.
+        If sResponse.Length > MSec AndAlso sResponse.Substring(0, MSec) = tmpCom AndAlso sResponse.LastIndexOf(Chr(13)) > MSec Then
             index = sResponse.LastIndexOf(Chr(13))
             ' Reply layout is the echoed number, a CR, the value and a final CR; e.g.
             ' "1040\r12.5\r" with MSec 4 gives Substring(5, 4) = "12.5".
@@ -143,6 +144,7 @@ ReadAgain:
                 Get_Response_From_ELRELIO = True
 
             Catch ex As Exception
+                m_CommPort.Close()
                 Get_Response_From_ELRELIO = False
             End Try
         Catch ex As Exception
@@ -201,8 +203,9 @@ ReadAgain:
             Thread.Sleep(200)
         End If
 
-        ' i_p still holds the auto-zero checkbox state at this point, and that state is what is
-        ' compared and written here.
+        ' No control on this form sets cow-mode-starts-by-reset, so i_p takes that setting itself
+        ' (not the auto-zero checkbox state) and the board keeps its value.
+        i_p = f_CowModeStartsByReset
         I_WIM_PARAM40 = f_CowModeStartsByReset
         If i_p <> I_WIM_PARAM40 Then
             Write_ELRELIO_WIM(cW_CowModeStartsByReset & i_p.ToString("0") & Chr(13), LBLWork, "0", sResponse)
@@ -380,7 +383,7 @@ ReadAgain:
             ' The progress bar moves 10 per write but never beyond its Maximum.
             If ProgressBar1.Value + 10 <= ProgressBar1.Maximum Then ProgressBar1.Value = ProgressBar1.Value + 10
         Catch ex As Exception
-
+            MessageBox.Show("Error writing", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
@@ -473,6 +476,7 @@ ReadAgain:
         If Timer_counter > 30000 Then Timer_counter = 0
 
         If lblErrMessage.Visible Then
+            Dim fntOld As Font = LbLWeight.Font
 
             ShowLBLErrorMessage(ErrorHiControl)
             ShowLBLErrorMessage(ErrorLoControl)
@@ -485,7 +489,8 @@ ReadAgain:
                     GrParameters.Enabled = Not lblErrMessage.Visible
                 End If
             End If
-            ' Font and message colour alternate every 2 ticks, which makes the message blink.
+            ' Font and message colour alternate every 2 ticks, which makes the message blink; the
+            ' font replaced is disposed.
             If Timer_counter Mod 4 = 0 Then
                 LbLWeight.Font = New Font("Arial", 14.25!, FontStyle.Bold Or FontStyle.Italic, GraphicsUnit.Point, CType(0, Byte))
                 lblErrMessage.ForeColor = Color.Red
@@ -495,6 +500,7 @@ ReadAgain:
                     lblErrMessage.ForeColor = Color.Yellow
                 End If
             End If
+            If LbLWeight.Font IsNot fntOld Then fntOld.Dispose()
         Else
         End If
         If LbLWeight.Visible Then
@@ -594,8 +600,8 @@ ReadAgain:
 
     Public Sub Show_data_not_changed()
         If Not User_Clicked_on_Form_Flag Then Exit Sub
-        ' The data count as changed only when all three flags are set.
-        Data_are_changed_Flag = Data1_are_changed_Flag And Data2_are_changed_Flag And DataD_are_changed_Flag
+        ' The data count as changed when any of the three flags is set.
+        Data_are_changed_Flag = Data1_are_changed_Flag Or Data2_are_changed_Flag Or DataD_are_changed_Flag
         If Data_are_changed_Flag Then Exit Sub
         If Not btnSaveToBord.Enabled Then
             ' Hit test on the save button; this is only done while the button is disabled.

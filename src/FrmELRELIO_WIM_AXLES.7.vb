@@ -458,8 +458,8 @@ Partial Public Class FrmELRELIO_WIM_AXLES
 
     Public Sub SaveToBord_FILL_Parameters(ByVal General_0__FromLibrary_1 As Integer)
 
-        Dim txt_Start_by_PC_only As Integer
-        Dim i_Start_by_PC_only As Integer
+        Dim txt_Start_by_PC_only As Integer = iStart_by_PC_only_Card
+        Dim i_Start_by_PC_only As Integer = iStart_by_PC_only_PC
         Dim sRes As String
         If txt_Start_by_PC_only <> i_Start_by_PC_only Then
             ' Write format is address, CR, whole-number value, CR. The 200 ms pause follows each

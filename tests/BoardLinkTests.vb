@@ -1,6 +1,6 @@
 ''' <summary>
 ''' The board over the serial link, played by the board stand-in: the board taken, its registers
-''' and weight read, a silent port refused.
+''' and weight read, a short reply read again, a silent port refused, parameters saved to the board.
 ''' </summary>
 Public Class BoardLinkTests
 
@@ -39,12 +39,43 @@ Public Class BoardLinkTests
     End Sub
 
     <Fact>
+    Public Sub ShortReplyIsReadAgainThenReported()
+        NewWorkDir()
+        ' A board that echoes the register number without its value.
+        Using board As New BoardLink(6, "", "stdbuf -o0 tr -d R"), answer As New DialogAnswerer
+            Dim frm As FrmELRELIO_WIM_AXLES = NewStation(6)
+            Dim sResponse As String = ""
+            frm.Read_ELRELIO_WIM("R1040" & vbCr, frm.LBLWork, "0", sResponse, "5")
+            Assert.Contains("Error reading", answer.AllText())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SilentPortIsRefused()
         NewWorkDir()
         Using silent As New BoardLink(6, "", "cat >/dev/null"), answer As New DialogAnswerer
             Dim frm As FrmELRELIO_WIM_AXLES = NewStation(6)
             Assert.False(frm.Is_ELRELIO_Port(6))
             Assert.Contains("Could not open 6 port", answer.AllText())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SaveToBoardKeepsCowModeResetAndWritesStartByPC()
+        NewWorkDir()
+        Using board As New BoardLink(5, ""), answer As New DialogAnswerer
+            Dim frm As FrmELRELIO_WIM_AXLES = NewStation(5)
+            Dim sResponse As String = ""
+            CallPrivate(frm, "Read_Wim_Parameters")
+            ' Auto-zero is on (1047 = 1): saving leaves cow-mode-starts-by-reset (1074 = 0) as it is.
+            CallPrivate(frm, "SaveToBord_WIM_Parameters")
+            frm.Read_ELRELIO_WIM("R1074" & vbCr, frm.LBLWork, "0", sResponse, "1")
+            Assert.Equal("0", frm.LBLWork.Text)
+            ' Start by PC only (1084 = 1) turned off goes to the board with the fill parameters.
+            frm.GetType().GetField("iStart_by_PC_only_PC", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(frm, 0)
+            frm.SaveToBord_FILL_Parameters(0)
+            frm.Read_ELRELIO_WIM("R1084" & vbCr, frm.LBLWork, "0", sResponse, "1")
+            Assert.Equal("0", frm.LBLWork.Text)
         End Using
     End Sub
 

@@ -38,8 +38,9 @@ Public Module TestUtil
     End Function
 
     ''' <summary>
-    ''' The board stand-in (or, given a command, a program that never answers) on the link
-    ''' COM&lt;n&gt; of the working folder, in a process group of its own that Dispose ends.
+    ''' The board stand-in (or, given a command, that program in its place, e.g. one that never
+    ''' answers) on the link COM&lt;n&gt; of the working folder, in a process group of its own that
+    ''' Dispose ends.
     ''' </summary>
     Public Class BoardLink
         Implements IDisposable
