@@ -284,7 +284,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
                 s = s + "0"
             Next
 
-            GetWindowsDirectory(s, StatusNetwork)
+            GetWindowsDirectory(s, s.Length)
             i = s.IndexOf(Chr(0))
             s = s.Substring(0, i)
 

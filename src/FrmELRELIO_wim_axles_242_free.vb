@@ -94,7 +94,8 @@ Do_Again:
     End Function
 
     ''' <summary>
-    ''' The file is looked up relative to the working directory, and only its first line is used.
+    ''' The file is looked up relative to the working directory, and only its first line is used;
+    ''' an empty file starts nothing.
     ''' </summary>
     Private Sub ReadStart_by_InputPARAM_fromFile()
         Dim strFileName As String = "Start_by_Input.txt"
@@ -102,7 +103,11 @@ Do_Again:
             Start_by_Input_Flag = True
             Dim fn As Integer = FreeFile()
             FileOpen(fn, strFileName, OpenMode.Input, , )
-            StartInputPARAM = LineInput(fn)
+            Try
+                StartInputPARAM = LineInput(fn)
+            Catch ex As Exception
+                Start_by_Input_Flag = False
+            End Try
             FileClose(fn)
         Else
             Start_by_Input_Flag = False
@@ -228,9 +233,9 @@ skip_set_USB2SCI_address:
                     If sFirstChar = "V" Then
                     Else
                         ' Code 0 ends the program. Codes 1 and -10 retry up to five reads and then
-                        ' try another baud rate. If no rate is left, the loop exits and parsing
-                        ' goes on with the reply as read. Code 9 is accepted. Any other code
-                        ' closes the port and returns False.
+                        ' try another baud rate. If no rate is left, the port stays closed and
+                        ' False is returned. Code 9 is accepted. Any other code closes the port
+                        ' and returns False.
                         Select Case Test_1st_Char(sFirstChar)
                             Case 0
                                 End
@@ -238,11 +243,13 @@ skip_set_USB2SCI_address:
                                 If TimeoutCounter < 5 Then Continue Do
                                 m_CommPort.Close()
                                 If Do_New_Baudrate(port) Then GoTo Repet
+                                Return False
                             Case -10
                                 If TimeoutCounter < 5 Then Continue Do
 
                                 m_CommPort.Close()
                                 If Do_New_Baudrate(port) Then GoTo Repet
+                                Return False
 
                             Case 9
                                 Card_version_pos = 9
@@ -624,13 +631,13 @@ readAgain:
     End Function
 
     ''' <summary>
-    ''' MenuItem64 must hold 64 slots. Only checked addresses get an item, and item n stands for
-    ''' address n + 1.
+    ''' MenuItem64 must hold 64 slots. Only checked addresses and the current one get an item, and
+    ''' item n stands for address n + 1.
     ''' </summary>
     Public Sub CreateItemsForConMenu()
         Dim AddressIndex As Integer
         Dim ItemIndex As Integer
-        Dim i As Integer
+        Dim i As Integer = -1
 
         iFirstRS485Address = iFirstRS485Address 'Which ever was the decision in the address selction box.
         iPrev_RS485Address = iFirstRS485Address
@@ -638,7 +645,7 @@ readAgain:
         For AddressIndex = 0 To 63
 
             Dim CheckState_ As CheckState = F_SEL_RS485Address.ChkLstbxRS485Address.GetItemCheckState(AddressIndex)
-            If CheckState_ = CheckState.Checked Then
+            If CheckState_ = CheckState.Checked Or AddressIndex + 1 = iFirstRS485Address Then
                 MenuItem64(AddressIndex) = New MenuItem()
                 ContextMenuSelectAddress.MenuItems.AddRange(New MenuItem() {MenuItem64(AddressIndex)})
                 MenuItem64(AddressIndex).Index = ItemIndex
@@ -661,9 +668,9 @@ readAgain:
 
     ''' <summary>
     ''' Returns 0 only when four replies in a row equal "#" &amp; address &amp; vbCr. Returns 2 when
-    ''' a reply is longer than that, 1 when it differs, and 3 on an exception. Example: address 12
-    ''' expects "#12" plus CR, 4 bytes, so a 5-byte reply returns 2. Each pass waits 700 ms after
-    ''' "n".
+    ''' a reply is longer than that, 1 when it differs, and 3 on no reply or an exception. Example:
+    ''' address 12 expects "#12" plus CR, 4 bytes, so a 5-byte reply returns 2. Each pass waits
+    ''' 700 ms after "n".
     ''' </summary>
     Public Function Command_n_(ByVal Rs485adr As Integer) As Integer
         Dim BytesRead As Integer
@@ -701,6 +708,7 @@ Repeat:
                     Return 1 'CommCard does not has that name but fits it
                 End If
             End If
+            Return 3 'No reply
         Catch e As Exception
             Return 3 'CommCard does not has that name and does not fits it
         End Try

@@ -136,6 +136,7 @@ Public Class frmInitELRELIOPort
                 ByVal e As System.EventArgs _
             ) _
         Handles Timer1.Tick
+        Dim OldFont As System.Drawing.Font = btnUserAction.Font
         If gSelectedPort < 1 Then
 
         End If
@@ -156,6 +157,8 @@ Public Class frmInitELRELIOPort
 
             End If
         End If
+        ' The font replaced above is released.
+        If Not btnUserAction.Font Is OldFont Then OldFont.Dispose()
 
     End Sub
 
@@ -632,9 +635,9 @@ Address0:
 
             Catch ex As Exception
                 FileClose(FileHandle)
-                ' Only a read past the end of the file, matched by message text, is treated as a
-                ' damaged file and retried after deleting it. Any other exception goes to DoStop.
-                If ex.Message = "Input past end of file." Then
+                ' Only a read past the end of the file is treated as a damaged file and retried
+                ' after deleting it. Any other exception goes to DoStop.
+                If TypeOf ex Is System.IO.EndOfStreamException Then
                     iBaudRateCur = iBaudRateCur
                     sShortPortName_defined_Flag = False
                     DeleteFile(cLastPortConfig_txt)

@@ -65,6 +65,27 @@ Public Class RS485Tests
     End Sub
 
     <Fact>
+    Public Sub MenuGivesTheCurrentAddressItsItemWhenItIsNotTicked()
+        NewWorkDir()
+        NewStation(3)
+        F_SEL_RS485Address = New FrmRS485Address
+        iFirstRS485Address = 0
+        F_SEL_RS485Address.AddressesScanning("*5*12")
+        iFirstRS485Address = 3
+        Try
+            MasterForm.CreateItemsForConMenu()
+            Dim menuItem64() As MenuItem = GetPrivate(MasterForm, "MenuItem64")
+            Dim menu As ContextMenu = GetPrivate(MasterForm, "_ContextMenuSelectAddress")
+            Assert.Equal({"RS485->3", "RS485->5", "RS485->12"}, menu.MenuItems.Cast(Of MenuItem).Select(Function(m) m.Text))
+            Assert.True(menuItem64(2).Checked)
+            Assert.False(menuItem64(2).Enabled)
+            Assert.Equal(3, iPrev_RS485Address)
+        Finally
+            iFirstRS485Address = 0
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ActivateNewAddressTakesOnlyACardThatAnswers()
         Dim board As BoardLink = StartBus("1,5")
         Try
