@@ -261,15 +261,15 @@ Partial Public Class FrmELRELIO_WIM_AXLES
     End Sub
 
     ''' <summary>
-    ''' Snaps a weight onto the resolution grid. Example with fResolution 0.5 and fResolution_factor
-    ''' 1: 10.3 / 0.5 = 20.6, minus 0.5 gives 20.1, CInt gives 20, then 20 + 0.5 = 20.5 rounds to
-    ''' the even 20, and 20 * 0.5 returns 10.0. Both CInt and Convert.ToInt32 round exact halves to
-    ''' the even integer.
+    ''' Snaps a weight onto the nearest step of the resolution grid. Example with fResolution 0.5
+    ''' and fResolution_factor 1: 10.3 / 0.5 = 20.6, CInt gives 21, and 21 * 0.5 returns 10.5; a
+    ''' weight on a step, such as 10.5 (21), keeps it. Both CInt and Convert.ToInt32 round exact
+    ''' halves to the even integer.
     ''' </summary>
     Private Function Get_DirectionWeight_with_Resolution(ByVal fWeight As Single)
-        Dim b As Integer = CInt((fWeight / fResolution - 0.5) / fResolution_factor)
+        Dim b As Integer = CInt((fWeight / fResolution) / fResolution_factor)
         Dim c As Integer = b
-        Get_DirectionWeight_with_Resolution = System.Convert.ToInt32(c * fResolution_factor + 0.5) * fResolution
+        Get_DirectionWeight_with_Resolution = System.Convert.ToInt32(c * fResolution_factor) * fResolution
     End Function
 
     Private Sub ChkGetResultsimmediately_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles ChkGetResultsimmediately.LostFocus
@@ -359,10 +359,11 @@ LL:             ke = sWgt.IndexOf("e")
                     End If
 
                     cr_pos = sWgt.IndexOf(vbCr)
-                    ' A CR at or before the "e", or no CR at all (-1), means the value is not
-                    ' first: ke + 5 characters after that CR are kept and scanned again. A
-                    ' Substring past the end throws and is handled by the read handler.
-                    If cr_pos <= ke Then
+                    ' A CR at or before the "e" means the value is not first: ke + 5 characters
+                    ' after that CR are kept and scanned again. A Substring past the end throws
+                    ' and is handled by the read handler. With no CR at all (-1) the reply is not
+                    ' complete, and nothing is shown.
+                    If 0 <= cr_pos And cr_pos <= ke Then
                         sWgt = sWgt.Substring(cr_pos + 1, ke + 5)
                         GoTo LL
                     End If

@@ -182,7 +182,9 @@ Partial Public Class FrmELRELIO_WIM_AXLES
                                             ' weight is left-padded to the other's length.
                                             ' Example: raw "000060" (6 chars) and weight "60.0" (4
                                             ' chars) give "  60.0", so the line keeps its width
-                                            ' after Replace.
+                                            ' after the replacement. A raw value is padded only
+                                            ' where the line has those spaces (and its separator)
+                                            ' before it; otherwise the line grows by the difference.
                                             If iLen_AxleValue > iLen_CurrentWeight Then
                                                 iDelta = iLen_AxleValue - iLen_CurrentWeight
                                                 sSpaces = New String(" ", iDelta)
@@ -190,11 +192,15 @@ Partial Public Class FrmELRELIO_WIM_AXLES
                                             ElseIf iLen_AxleValue < iLen_CurrentWeight Then
                                                 iDelta = iLen_CurrentWeight - iLen_AxleValue
                                                 sSpaces = New String(" ", iDelta)
-                                                sNewAxleValue = (sSpaces & sNewAxleValue)
+                                                If sNewAxleString.IndexOf(" " & sSpaces & sNewAxleValue) >= 0 Then sNewAxleValue = (sSpaces & sNewAxleValue)
                                             Else
 
                                             End If
-                                            sAxleValue = sNewAxleString.Replace(sNewAxleValue, sWeigth)
+                                            ' Only the weight field, the first match after the axle
+                                            ' number, is replaced; the same digits in the speed or
+                                            ' distance stay.
+                                            Dim iValuePos As Integer = sNewAxleString.IndexOf(sNewAxleValue, iCommaIdx)
+                                            sAxleValue = sNewAxleString.Remove(iValuePos, sNewAxleValue.Length).Insert(iValuePos, sWeigth)
                                             ' Any pending text in mmGlobalAxleString goes into the
                                             ' list once, before this axle, and is then cleared.
                                             If (mmGlobalAxleString <> "") Then
@@ -282,8 +288,9 @@ dont_Read_new_Axle_First:
                                 'TEST MODE
                             Else
                                 ' "<" requests one reading, and up to 8 characters are read back.
-                                ' When nothing arrives, szA2DWgt keeps the previous pass's value,
-                                ' because it is declared outside the loop.
+                                ' szA2DWgt is cleared first, so a pass where nothing arrives counts
+                                ' as a non-numeric reply below.
+                                szA2DWgt = ""
                                 m_CommPort.WriteCOM("<")
                                 iTimeCounterCOMouts = m_CommPort.ReadCOM(8)
                                 If (iTimeCounterCOMouts > 0) Then
@@ -373,15 +380,19 @@ dont_Do_Outputs:
                     Application.DoEvents()
                 End While
 
-                ' Reached only after A2D_WGT_Flag is cleared. The port is then closed.
+                ' Reached only after A2D_WGT_Flag is cleared. The port is then closed; an error
+                ' in the loop closes it too and is shown to the user.
                 m_CommPort.Close()
             Catch ex As Exception
                 'COM.ERROR 3
                 A2D_WGT_Error = 3
+                m_CommPort.Close()
+                MessageBox.Show("Card communication error " & A2D_WGT_Error & ": " & ex.Message, "Attention!!!", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End Try
-        Catch
+        Catch ex As Exception
             'COM.ERROR 4
             A2D_WGT_Error = 4
+            MessageBox.Show("Card communication error " & A2D_WGT_Error & ": " & ex.Message, "Attention!!!", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
     End Sub
 
@@ -551,7 +562,7 @@ dont_Do_Outputs:
                 fResponse = 11
             End If
 
-            sResolutionCalib = ResolutionCalib(iUnit)
+            sResolutionCalib = ResolutionCalib(fResponse)
             fResolution = CSng(sResolutionCalib)
             If IsNumeric2(sResolutionCalib) Then
                 Dim resTmp As Single

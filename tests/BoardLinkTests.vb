@@ -25,7 +25,7 @@ Public Class BoardLinkTests
     <Fact>
     Public Sub BadRegisterValueIsShownAsItsDefault()
         NewWorkDir()
-        Using board As New BoardLink(5, "--reg 25=abc --reg 23=64")
+        Using board As New BoardLink(5, "--reg 25=abc --reg 23=64 --reg 5=20")
             Dim frm As FrmELRELIO_WIM_AXLES = NewStation(5)
             Dim sResponse As String = ""
             frm.Read_ELRELIO_WIM("R23" & vbCr, frm.txtFilter1, "0", sResponse, "32")
@@ -35,6 +35,36 @@ Public Class BoardLinkTests
             Assert.Equal("10", frm.txtDecimator.Text)
             Assert.Equal(Color.Yellow, frm.txtDecimator.BackColor)
             Assert.Equal(Color.Red, frm.txtDecimator.ForeColor)
+            ' Resolution index 20 lies past 17: the default index 11, resolution 2, is taken.
+            CallPrivate(frm, "Read_Wim_Parameters")
+            Assert.Equal(2.0F, GetPrivate(frm, "fResolution"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub WeightReplyWithoutCRIsNotShown()
+        NewWorkDir()
+        ' A board whose "?" reply ends with a line feed instead of its CR.
+        File.WriteAllText("reply.txt", "1.234500e+02" & vbLf)
+        Using board As New BoardLink(5, "", "head -c1 >/dev/null; cat reply.txt; cat >/dev/null")
+            Dim frm As FrmELRELIO_WIM_AXLES = NewStation(5)
+            Dim sShown As String = frm.DLED_CurWGT.Text
+            m_CommPort.Open(5, iBaudRateCur, 8, COMport_DirectUSB.DataParity.Parity_None, COMport_DirectUSB.DataStopBit.StopBit_1, 4096)
+            Dim t As New Threading.Thread(Sub() CallPrivate(frm, "Get_Current_Weight")) With {.IsBackground = True}
+            t.Start()
+            Assert.True(t.Join(10000), "Get_Current_Weight did not return")
+            Assert.Equal(sShown, frm.DLED_CurWGT.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PollingAPortThatCannotBeOpenedIsReported()
+        NewWorkDir()
+        Using answer As New DialogAnswerer
+            ' No COM7 in the working folder.
+            Dim frm As FrmELRELIO_WIM_AXLES = NewStation(7)
+            CallPrivate(frm, "do_A2D_WGT")
+            Assert.Single(answer.Texts)
         End Using
     End Sub
 

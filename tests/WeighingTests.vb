@@ -119,6 +119,42 @@ Public Class WeighingTests
     End Sub
 
     <Fact>
+    Public Sub AxleLineShowsCorrectedWeightOnItsOwnStep()
+        NewWorkDir()
+        ' A board that answers the first byte with one axle line, its fields one space apart.
+        File.WriteAllText("axle.txt", "#1 15 15 0" & vbCrLf)
+        Using board As New BoardLink(3, "", "head -c1 >/dev/null; cat axle.txt; cat >/dev/null"), answer As New DialogAnswerer
+            Dim frm As FrmELRELIO_WIM_AXLES = NewForm("3", "3", "2")
+            SetField(frm, "m_ELRELIOPort", 3)
+            m_CommPort = New COMport_DirectUSB
+            ' Resolution 0.5 with factor 1, direction factor 1.1: 15 * 1.1 = 16.5, an odd step; the
+            ' speed 15 stays.
+            SetField(frm, "fResolution", 0.5F)
+            SetField(frm, "fResolution_factor", 1.0F)
+            SetField(frm, "gsCurResolutionFormat", "0.0")
+            SetField(frm, "fCurrDirectionFactor", 1.1F)
+            Start_Train_Flag = True
+            ' The run's "w" once the port is open, then the end of the run.
+            Dim iTick As Integer = 0
+            Dim tmr As New Timer With {.Interval = 1500, .Enabled = True}
+            AddHandler tmr.Tick, Sub()
+                                     iTick += 1
+                                     If iTick = 1 Then
+                                         m_CommPort.WriteCOM("w")
+                                     Else
+                                         tmr.Enabled = False
+                                         Start_Train_Flag = False
+                                         SetField(frm, "A2D_WGT_Flag", False)
+                                     End If
+                                 End Sub
+            CallPrivate(frm, "do_A2D_WGT")
+            tmr.Dispose()
+            Assert.Equal("#1 16.5 15 0", Ctl(frm, "TxtGetText").Text.Trim())
+            Assert.Empty(answer.Texts)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AxleCountThatDoesNotFitGivesUnexpectedAxlesReport()
         NewWorkDir()
         Dim frm As FrmELRELIO_WIM_AXLES = NewForm("4", "4", "4")
