@@ -53,6 +53,7 @@ Public Class BoardLinkTests
             Dim t As New Threading.Thread(Sub() CallPrivate(frm, "Get_Current_Weight")) With {.IsBackground = True}
             t.Start()
             Assert.True(t.Join(10000), "Get_Current_Weight did not return")
+            m_CommPort.Close()
             Assert.Equal(sShown, frm.DLED_CurWGT.Text)
         End Using
     End Sub
