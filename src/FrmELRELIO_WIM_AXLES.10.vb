@@ -273,7 +273,7 @@ loop1:
 
                 ' Fields are order number, weight, speed in km/h and distance in mm. Fewer than
                 ' four fields, or a non-numeric one, throws in the conversions below and the catch
-                ' logs it, leaving TxtResults_Text as it was.
+                ' logs it and puts the error in TxtResults_Text.
                 sGivenAxleArray = sAxleLine.Split(",")
                 ' The first character of the order field is dropped, leaving only the number.
                 STRU_axle(i).OrderNumder = sGivenAxleArray(0).Substring(1)
@@ -402,6 +402,7 @@ loop1:
 
         Catch ex As Exception
             AppendLogFile("Do_Report_String_3()", "? ex ", ex.Message)
+            TxtResults_Text = "ERROR" + vbNewLine + ex.Message
         End Try
 
     End Sub
@@ -456,7 +457,7 @@ loop1:
 
             sWimAxleArray = sLine.Split(",")
             iCoutAppr = UBound(sWimAxleArray) + 1
-            If iCoutAppr <= 3 Then DoStop() 'CRASH
+            If iCoutAppr <= 3 Then DoStop() : Exit Sub 'CRASH
             ' ReDim Preserve sets the upper bound to exactly index, so axles must arrive with
             ' rising indexes; a smaller index drops every entry above it.
             ReDim Preserve STRU_axleRT(index) 'the previous information is saved
@@ -472,7 +473,8 @@ loop1:
                     DoStop() 'Crash
                 End If
             Else
-                ' Missing trailing fields get fixed fallback values instead of readings.
+                ' Fixed fallback values for missing trailing fields; not reached, as a line with
+                ' fewer than four fields has left above.
                 STRU_axleRT(index).OrderNumder = 11 'init
             End If '-------------------------------------------------------
 
@@ -686,15 +688,15 @@ loop1:
 
         For i = 0 To N - 1 'find position of the first nozero
             sTma = sTempLeft.Substring(i, 1)
-            If sTma <> "0" Then
+            If sTma <> "0" Or i = N - 1 Then
                 sSpaces = New String(" "c, i)
                 Exit For
             End If
         Next
 
         ' Leading zeros of the integer part become spaces, so the width stays fixed and columns
-        ' line up: "00123.45" gives "  123.45". A string starting with "-" or "." comes back
-        ' unchanged.
+        ' line up: "00123.45" gives "  123.45" and "00000.50" gives "    0.50", the last digit
+        ' before the point being kept. A string starting with "-" or "." comes back unchanged.
         Return sSpaces + sTempLeft.Substring(i) + sTempRight
 
     End Function        ' of KillLeadingZeros

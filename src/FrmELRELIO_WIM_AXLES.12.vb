@@ -128,9 +128,14 @@ Partial Public Class FrmELRELIO_WIM_AXLES
                     lblErrMessage.Visible = True
                     btnConfirmParameters.Visible = False
 
-                    ' Poll every 150 ms until all four fields have values. The outer loop then
-                    ' shows the Confirm button again.
+                    ' Poll every 150 ms until all four fields have values, or until the operator
+                    ' cancels. The outer loop then shows the Confirm button again.
                     While Are_Parameter_N_A()
+                        If User_clcked_CancelReport_Flag Then
+                            lblErrMessage.Visible = False
+                            User_clcked_CancelReport_Flag = False
+                            Exit Sub
+                        End If
                         Delay(150)
                         System.Windows.Forms.Application.DoEvents()
                     End While
@@ -267,6 +272,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
         Catch ex As Exception
 
             AppendLogFile("GetGenWimStringFrom_Axles_File()", "ex", ex.Message)
+            FileClose(fnum_Axles_File)
             Return "BAFS13"
         End Try
 

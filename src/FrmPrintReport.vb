@@ -75,10 +75,10 @@ Public Class FrmPrintReport
 
         With dlg
             .Document = pdoc
-            ' The dialog edits the document's own default settings, so forcing portrait here
-            ' resets the orientation every time it opens.
-            .PageSettings = pdoc.DefaultPageSettings
-            pdoc.DefaultPageSettings.Landscape = False
+            ' The dialog edits a copy of the document's default settings, opened in portrait;
+            ' only OK puts the copy in their place, so Cancel keeps the orientation chosen before.
+            .PageSettings = CType(pdoc.DefaultPageSettings.Clone(), System.Drawing.Printing.PageSettings)
+            .PageSettings.Landscape = False
         End With
 
         Dim ds As DialogResult = dlg.ShowDialog
@@ -97,7 +97,7 @@ Public Class FrmPrintReport
         Dim CharsToPrint As Integer
         Dim LinesPerPage As Integer
         Dim LinesPrinted As Integer
-        Dim printFont As Font = New Font("Microsoft Sans Serif", 24)
+        Dim printFont As Font
 
         ' Set the printing font to the text box font
         printFont = txtResults.Font
@@ -259,6 +259,7 @@ Public Class FrmPrintReport
                 txtResults.Text &= FileLine
             Catch ex As Exception
                 MasterForm.AppendLogFile("PrintReport:btnSaveToFile_Click(2) ", "ex", ex.Message)
+                MessageBox.Show("The report was not saved to " & ToBeSavedFileName & "." & vbCrLf & ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
         End If
     End Sub

@@ -80,7 +80,52 @@ Public Class ReportTests
 
         Dim noEndDate() As String = FileEnd.Where(Function(l) Not l.StartsWith("End Date")).ToArray()
         Assert.Equal("BAFS11", CallPrivate(frm, "GetGenWimStringFrom_Axles_File", AxlesFile("4", noEndDate)))
-        Assert.Equal("BAFS13", CallPrivate(frm, "GetGenWimStringFrom_Axles_File", AxlesFile("4", {})))
+        ' A data block that runs to the end of the file is refused, and the file is closed again.
+        Dim cutShort As String = AxlesFile("4", {})
+        Assert.Equal("BAFS13", CallPrivate(frm, "GetGenWimStringFrom_Axles_File", cutShort))
+        File.Open(cutShort, FileMode.Open, FileAccess.ReadWrite, FileShare.None).Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub CancelWhileParametersAreNAEndsTheReportFromFile()
+        NewWorkDir()
+        Dim frm As New FrmELRELIO_WIM_AXLES
+        MasterForm = frm
+        CallPrivate(frm, "Do_DATA_Folders")
+        Dim cbxNames() As String = {"cbxLocomotiveNumberOfAxles", "cbxNumberOfAxlesPerWagon", "cbxLastWagonNumberOfAxles"}
+        For Each n In cbxNames
+            Combo(frm, n).Items.AddRange({"N/A", "2", "4"})
+        Next
+        Dim f As String = AxlesFile("N/A", FileEnd)
+        Dim lbl As Label = frm.Controls.Find("lblErrMessage", True)(0)
+        ' The operator picks the file, is told that parameters are N/A and clicks Cancel; should
+        ' the wait go on, the parameters are filled 5 s later so that it ends.
+        Dim tCancel As Date = Date.MaxValue
+        Dim bFilled As Boolean
+        Using t As New Timer With {.Interval = 200, .Enabled = True}
+            AddHandler t.Tick, Sub()
+                                   For Each d As Form In Application.OpenForms
+                                       If d.Visible AndAlso d.Text = "Select Axles File Name to Create the Report" Then
+                                           d.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = f
+                                           d.AcceptButton.PerformClick()
+                                           Return
+                                       End If
+                                   Next
+                                   If tCancel = Date.MaxValue AndAlso lbl.Text.StartsWith("Please first specify") Then
+                                       tCancel = Now
+                                       CallPrivate(frm, "btnCancelReport_Click", Nothing, EventArgs.Empty)
+                                   ElseIf (Now - tCancel).TotalSeconds > 5 AndAlso Not bFilled Then
+                                       bFilled = True
+                                       For Each n In cbxNames
+                                           Combo(frm, n).Text = "2"
+                                       Next
+                                   End If
+                               End Sub
+            CallPrivate(frm, "Do_Report_From_file")
+        End Using
+        Assert.NotEqual(Date.MaxValue, tCancel)
+        Assert.False(bFilled)
+        Assert.Equal("N/A", Combo(frm, cbxNames(0)).Text)
     End Sub
 
     <Fact>
@@ -107,6 +152,18 @@ Public Class ReportTests
         Dim f As String = Path.Combine(Path.GetDirectoryName(Directory.GetCurrentDirectory()), "WIM-DATA", "REPORTS", "Report_04_Mar_2026_07_08_09.txt")
         Assert.Equal({f, "Source File: /a/Axles_1.txt", "TRAIN REPORT", "End Date:04/03/2026", "End Time:07:08:09", ""}, File.ReadAllLines(f))
         Assert.StartsWith(f & vbCrLf & "Source File:", txt.Text)
+
+        ' While the report file is held open elsewhere, saving over it fails, and the user is told so.
+        Using t As New Timer With {.Interval = 100, .Enabled = True}, held As FileStream = File.Open(f, FileMode.Open, FileAccess.Read, FileShare.None),
+              replace As New DialogAnswerer("Yes"), answer As New DialogAnswerer
+            AddHandler t.Tick, Sub()
+                                   For Each d As Form In Application.OpenForms
+                                       If d.Visible AndAlso d.Text = "Select File Name to save the Report" Then d.AcceptButton.PerformClick() : Exit For
+                                   Next
+                               End Sub
+            CallPrivate(rep, "btnSaveToFile_Click", Nothing, EventArgs.Empty)
+            Assert.Contains("The report was not saved to " & f, answer.AllText())
+        End Using
     End Sub
 
 End Class

@@ -119,7 +119,7 @@ Public Class WeighingTests
     End Sub
 
     <Fact>
-    Public Sub AxleCountThatDoesNotFitGivesUnexpectedAxlesReport()
+    Public Sub AxleCountThatDoesNotFitOrAxleLineCutShortGivesErrorReport()
         NewWorkDir()
         Dim frm As FrmELRELIO_WIM_AXLES = NewForm("4", "4", "4")
         Using answer As New DialogAnswerer
@@ -134,6 +134,10 @@ Public Class WeighingTests
             Next
             Assert.Equal(2, answer.Texts.Where(Function(t) t.StartsWith("Unexpected no. of axles.")).Count())
         End Using
+        ' An axle line without its distance gives an error, not the report made before it.
+        SetField(frm, "sWimGeneralString_N_W_S_d", "#1 1000 20" & vbCrLf)
+        CallPrivate(frm, "Do_Report_String_3")
+        Assert.StartsWith("ERROR" & vbNewLine, GetPrivate(frm, "TxtResults_Text"))
     End Sub
 
     <Fact>
