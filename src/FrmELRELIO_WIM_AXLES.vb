@@ -139,7 +139,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
     Private Const csYesToRestoreFileNoToTerminate As String = "Click 'Yes' if you want to restore this file with default parameters." & vbCrLf & "Click 'No' If you want to terminate the application."
     Private Const cN_A As String = "N/A"
     Private Const cParameters_are_N_A As String = "Please first specify the parameter(s) that are N/A"
-    Private LastPath As String
+    Friend LastPath As String
     Private Const cReportLine As String = "-----------------------------"
     Public NewFileDefined As Boolean
     ''' <summary>

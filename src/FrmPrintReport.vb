@@ -240,7 +240,7 @@ Public Class FrmPrintReport
         If MasterForm.SelectFileNameForSave("Report_", "Select File Name to save the Report", "Report_" & DefaultFileName) = False Then
         Else
 
-            ToBeSavedFileName = System.IO.Path.Combine(MasterForm.sLastPathREPORTS, MasterForm.AutoFileName)
+            ToBeSavedFileName = System.IO.Path.Combine(MasterForm.LastPath, MasterForm.AutoFileName)
             Try
                 Dim FileLine As String = Nothing
                 Dim SourceFileIndex As Integer = txtResults.Text.IndexOf("Source File: ")

@@ -139,29 +139,39 @@ Public Class ReportTests
         txt.Text = "/old/Report_x.txt" & vbCrLf & "Source File: /a/Axles_1.txt" & vbCrLf & "TRAIN REPORT" & vbCrLf &
                    "End Date:04/03/2026" & vbCrLf & "End Time:07:08:09" & vbCrLf
 
-        ' The Save dialog is answered with its own suggestion.
-        Using t As New Timer With {.Interval = 100, .Enabled = True}
-            AddHandler t.Tick, Sub()
-                                   For Each d As Form In Application.OpenForms
-                                       If d.Visible AndAlso d.Text = "Select File Name to save the Report" Then d.AcceptButton.PerformClick() : Exit For
-                                   Next
-                               End Sub
-            CallPrivate(rep, "btnSaveToFile_Click", Nothing, EventArgs.Empty)
-        End Using
+        ' The Save dialog is answered with its own suggestion, or with the path typed in its name box.
+        Dim save As Action(Of String) =
+            Sub(sTyped)
+                Using t As New Timer With {.Interval = 100, .Enabled = True}
+                    AddHandler t.Tick, Sub()
+                                           For Each d As Form In Application.OpenForms
+                                               If d.Visible AndAlso d.Text = "Select File Name to save the Report" Then
+                                                   If sTyped IsNot Nothing Then d.ActiveControl.Text = sTyped ' the name box
+                                                   d.AcceptButton.PerformClick() : Exit For
+                                               End If
+                                           Next
+                                       End Sub
+                    CallPrivate(rep, "btnSaveToFile_Click", Nothing, EventArgs.Empty)
+                End Using
+            End Sub
+        save(Nothing)
 
         Dim f As String = Path.Combine(Path.GetDirectoryName(Directory.GetCurrentDirectory()), "WIM-DATA", "REPORTS", "Report_04_Mar_2026_07_08_09.txt")
         Assert.Equal({f, "Source File: /a/Axles_1.txt", "TRAIN REPORT", "End Date:04/03/2026", "End Time:07:08:09", ""}, File.ReadAllLines(f))
         Assert.StartsWith(f & vbCrLf & "Source File:", txt.Text)
 
+        ' A name in another folder is saved there, and the report of the same name under REPORTS
+        ' stays as it was.
+        File.WriteAllText(f, "kept")
+        Dim sOther As String = Path.Combine(Directory.GetCurrentDirectory(), "Report_04_Mar_2026_07_08_09.txt")
+        save(sOther)
+        Assert.Equal("kept", File.ReadAllText(f))
+        Assert.Equal(sOther, File.ReadAllLines(sOther)(0))
+
         ' While the report file is held open elsewhere, saving over it fails, and the user is told so.
-        Using t As New Timer With {.Interval = 100, .Enabled = True}, held As FileStream = File.Open(f, FileMode.Open, FileAccess.Read, FileShare.None),
+        Using held As FileStream = File.Open(f, FileMode.Open, FileAccess.Read, FileShare.None),
               replace As New DialogAnswerer("Yes"), answer As New DialogAnswerer
-            AddHandler t.Tick, Sub()
-                                   For Each d As Form In Application.OpenForms
-                                       If d.Visible AndAlso d.Text = "Select File Name to save the Report" Then d.AcceptButton.PerformClick() : Exit For
-                                   Next
-                               End Sub
-            CallPrivate(rep, "btnSaveToFile_Click", Nothing, EventArgs.Empty)
+            save(f)
             Assert.Contains("The report was not saved to " & f, answer.AllText())
         End Using
     End Sub
