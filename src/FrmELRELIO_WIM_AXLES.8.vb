@@ -219,9 +219,9 @@ Partial Public Class FrmELRELIO_WIM_AXLES
                 Return 2
             Case 9 To 11 '"0.5", "1", "2"
                 Return 1
-            Case 12 To 14 '"5", "10", "20"
+            Case 12 '"5"
                 Return 0
-            Case 15 To 17 '"50", "100", "200"
+            Case 13 To 17 '"10", "20", "50", "100", "200"
                 ' Codes 11 and up are not decimal counts: code-10 is the power of ten the value is
                 ' divided by.
                 Return 11 ' means -10+1= divide on 10
@@ -685,7 +685,8 @@ Partial Public Class FrmELRELIO_WIM_AXLES
             i_CW_result_length = CW_result.Length
 
             ' The fields are cut at fixed offsets: 2-7, 7-20 for the weight, and 22-26 for the
-            ' state. A reply shorter than 21 characters throws before the weight is parsed.
+            ' state. A reply shorter than 21 characters throws before the weight is parsed; the
+            ' error is logged and 0 returned. A reply without the time marker is logged.
             temp_WGT_Y_string = CW_result.Substring(2, 6) '2,3,4,5,6,7
             sWGT = CW_result.Substring(7, 14) '8 9..11..14
             ' get the time counter? Like [mS]:9 00056
@@ -693,12 +694,12 @@ Partial Public Class FrmELRELIO_WIM_AXLES
             If iIndexOf_ms > 0 Then
                 temp_WGT_STATE = CW_result.Substring(22, 5) '23 24 25 26 27
             Else
-                Stop
+                AppendLogFile("ExtracyWgt()", CW_result, " --- ")
             End If
 
             x = CSng(sWGT)
         Catch ex As Exception
-            Stop
+            AppendLogFile("ExtracyWgt()", "exMsg", ex.Message)
         End Try
         Return x
 

@@ -284,6 +284,11 @@ Partial Public Class FrmELRELIO_WIM_AXLES
             lblErrMessage.Text = "Current weight: " + DLED_CurWGT.Text + " " + LbLUnit.Text + "  > Threshold " + txtThreshold.Text + " " + LbLUnit.Text
             lblErrMessage.Visible = True
             Timer_counter = 0
+            ' No run starts, so the correction-factor table locked above is unlocked again.
+            If CmnuShowCorrFactorTable.Enabled = False Then
+                frm_CorrFactorTable.ChkActivate.Enabled = True
+                frm_CorrFactorTable.Do_Table_Enabled(True)
+            End If
             Exit Sub
         Else
             If GrFiltering.Visible Then
@@ -303,7 +308,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
             Me.Text = ""
             iRetryCnt = 0
 ' Handshake into WIM mode: send "w", wait 150 ms, then send "V". The board's reply must contain
-' "Wim-mode"; a reply of 8 or more characters without it resends both commands.
+' "Wim-mode"; any other reply, also one shorter than 8 characters, resends both commands.
 loop_get_WimSignature:
             m_CommPort.Write("w")
             Delay(150)
@@ -336,15 +341,25 @@ loop_get_WimSignature_1:
                         Me.Text = Me.Text + "R"
                         Exit Try
                     End If
-                    Me.Text = Me.Text + "W"
-                    System.Windows.Forms.Application.DoEvents()
-                    GoTo loop_get_WimSignature
                 End If
+                Me.Text = Me.Text + "W"
+                System.Windows.Forms.Application.DoEvents()
+                GoTo loop_get_WimSignature
             Catch exc As Exception
                 ' Only the exact timeout message text counts as "no reply yet"; any other
                 ' exception shows its message and ends the application.
                 If exc.Message = WimSignature Then
                     Me.Text = Me.Text + "E"
+                    ' Every timeout counts toward the limit, whichever way the handshake is retried.
+                    System.Windows.Forms.Application.DoEvents()
+                    iRetryCnt = iRetryCnt + 1
+                    If iRetryCnt > 10 Then
+                        MessageBox.Show("Board does not respond to Wim-mode." + vbCrLf + "Application will terminate.", _
+                                        "Attention", _
+                                        MessageBoxButtons.OK, _
+                                        MessageBoxIcon.Error)
+                        End
+                    End If
                     If Is_GetResultsImmediately_on() = False Then
                         MessageBox.Show(" Parameter 'Get results immediately is off'." + ControlChars.CrLf + _
                                         "Please, close this application, " + ControlChars.CrLf + _
@@ -361,18 +376,7 @@ loop_get_WimSignature_1:
                             GoTo loop_get_WimSignature
                         End If
                     End If
-
-                    System.Windows.Forms.Application.DoEvents()
-                    iRetryCnt = iRetryCnt + 1
-                    If iRetryCnt > 10 Then
-                        MessageBox.Show("Board does not respond to Wim-mode." + vbCrLf + "Application will terminate.", _
-                                        "Attention", _
-                                        MessageBoxButtons.OK, _
-                                        MessageBoxIcon.Error)
-                        End
-                    Else
-                        GoTo loop_get_WimSignature
-                    End If
+                    GoTo loop_get_WimSignature
                 Else
                     MessageBox.Show(exc.Message, "Attention", _
                                     MessageBoxButtons.OK, _

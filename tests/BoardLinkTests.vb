@@ -23,6 +23,16 @@ Public Class BoardLinkTests
     End Sub
 
     <Fact>
+    Public Sub WeightIsFormattedInStepsOfTenAndTwenty()
+        NewWorkDir()
+        Init_Resolution()
+        Dim frm As New FrmELRELIO_WIM_AXLES
+        ' Resolution indexes 13 and 14: 10 and 20.
+        Assert.Equal("1230", CallPrivate(frm, "Get_WeightInReosolutionFormat", 1234.0F, CByte(13)))
+        Assert.Equal("1240", CallPrivate(frm, "Get_WeightInReosolutionFormat", 1234.0F, CByte(14)))
+    End Sub
+
+    <Fact>
     Public Sub BadRegisterValueIsShownAsItsDefault()
         NewWorkDir()
         Using board As New BoardLink(5, "--reg 25=abc --reg 23=64")

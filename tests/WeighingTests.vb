@@ -119,6 +119,30 @@ Public Class WeighingTests
     End Sub
 
     <Fact>
+    Public Sub ShortReplyToStartIsNotTakenForWimMode()
+        Dim work As String = NewWorkDir()
+        ' A board whose first answer to "V" is short ("OK"), every later one "Wim-mode"; "(" echoed.
+        File.WriteAllText("board.sh", "n=0; while IFS= read -r -n1 -d '' c; do case ""$c"" in V) n=$((n+1)); " &
+                          "if [ $n -lt 2 ]; then printf 'OK\r'; else printf 'Wim-mode\r\n'; fi;; '(') printf '(';; esac; done")
+        Dim board As New BoardLink(3, "", "bash " & Path.Combine(work, "board.sh"))
+        Try
+            Dim frm As FrmELRELIO_WIM_AXLES = NewForm("3", "3", "2")
+            SetField(frm, "fCard_version", 3.1193F)
+            Ctl(frm, "DLED_CurWGT").Text = "0"
+            m_CommPort = New COMport_DirectUSB
+            m_CommPort.Open(3, iBaudRateCur, 8, COMport_DirectUSB.DataParity.Parity_None, COMport_DirectUSB.DataStopBit.StopBit_1, 4096)
+            CallPrivate(frm, "DoStartTrain")
+            ' Start is asked again and the run starts in Wim-mode.
+            Assert.Equal("WIM Wait...", Ctl(frm, "mtrxTrainIsRunnig").Text)
+            Assert.Equal("Stop", Ctl(frm, "btnStartEnd_Train").Text)
+        Finally
+            board.Dispose()
+            Start_Train_Flag = False
+            If m_CommPort IsNot Nothing Then m_CommPort.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub AxleCountThatDoesNotFitGivesUnexpectedAxlesReport()
         NewWorkDir()
         Dim frm As FrmELRELIO_WIM_AXLES = NewForm("4", "4", "4")
