@@ -143,6 +143,45 @@ Public Class WeighingTests
     End Sub
 
     <Fact>
+    Public Sub StartThatKeepsTimingOutEndsAfterTheRetryLimit()
+        Dim work As String = NewWorkDir()
+        ' A board that echoes "(" (get results immediately on) and leaves "V" unanswered; only after
+        ' 40 s, so that a start that never gives up still ends the test, does it answer "Wim-mode".
+        Dim sLate As String = Path.Combine(work, "late")
+        File.WriteAllText("board.sh", "while IFS= read -r -n1 -d '' c; do case ""$c"" in V) [ -f " & sLate & " ] && " &
+                          "printf 'Wim-mode\r\n';; '(') printf '(';; esac; done")
+        Dim board As New BoardLink(3, "", "bash " & Path.Combine(work, "board.sh"))
+        Dim late As New Threading.Timer(Sub() File.WriteAllText(sLate, ""), Nothing, 40000, Threading.Timeout.Infinite)
+        ' The limit's message ends the application; the test leaves it by an exception instead.
+        Dim answer As New DialogAnswerer("-")
+        Dim tmr As New Timer With {.Interval = 200, .Enabled = True}
+        AddHandler tmr.Tick, Sub()
+                                 If answer.Texts.Count = 0 Then Return
+                                 tmr.Enabled = False
+                                 Throw New OperationCanceledException()
+                             End Sub
+        Try
+            Dim frm As FrmELRELIO_WIM_AXLES = NewForm("3", "3", "2")
+            SetField(frm, "fCard_version", 3.1193F)
+            Ctl(frm, "DLED_CurWGT").Text = "0"
+            m_CommPort = New COMport_DirectUSB
+            m_CommPort.Open(3, iBaudRateCur, 8, COMport_DirectUSB.DataParity.Parity_None, COMport_DirectUSB.DataStopBit.StopBit_1, 4096)
+            Assert.Throws(Of OperationCanceledException)(Sub() CallPrivate(frm, "DoStartTrain"))
+            Assert.StartsWith("Board does not respond to Wim-mode.", answer.AllText())
+        Finally
+            tmr.Dispose()
+            answer.Dispose()
+            late.Dispose()
+            For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType().Name = "MessageBoxForm").ToList()
+                f.Close()
+            Next
+            board.Dispose()
+            Start_Train_Flag = False
+            If m_CommPort IsNot Nothing Then m_CommPort.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub AxleCountThatDoesNotFitGivesUnexpectedAxlesReport()
         NewWorkDir()
         Dim frm As FrmELRELIO_WIM_AXLES = NewForm("4", "4", "4")
