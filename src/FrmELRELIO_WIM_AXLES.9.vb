@@ -254,8 +254,8 @@ Partial Public Class FrmELRELIO_WIM_AXLES
         Dim result1 As System.Windows.Forms.DialogResult
 
         ' Before a run, pending correction-factor edits must be saved or undone, and the table is
-        ' locked until DoStopTrain. No is the default button, so pressing Enter discards the
-        ' edits.
+        ' locked until DoStopTrain (or until the threshold check below refuses the start). No is
+        ' the default button, so pressing Enter discards the edits.
         If CmnuShowCorrFactorTable.Enabled = False Then
             If frm_CorrFactorTable.btnSave.Enabled = True Then
                 'If File has changed
@@ -284,10 +284,11 @@ Partial Public Class FrmELRELIO_WIM_AXLES
             lblErrMessage.Text = "Current weight: " + DLED_CurWGT.Text + " " + LbLUnit.Text + "  > Threshold " + txtThreshold.Text + " " + LbLUnit.Text
             lblErrMessage.Visible = True
             Timer_counter = 0
-            ' No run starts, so the correction-factor table locked above is unlocked again.
+            ' No run starts, so the correction-factor table locked above is unlocked again, its
+            ' fields as its Activate box sets them.
             If CmnuShowCorrFactorTable.Enabled = False Then
                 frm_CorrFactorTable.ChkActivate.Enabled = True
-                frm_CorrFactorTable.Do_Table_Enabled(True)
+                frm_CorrFactorTable.Do_Table_Enabled(frm_CorrFactorTable.ChkActivate.Checked)
             End If
             Exit Sub
         Else
