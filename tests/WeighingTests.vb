@@ -154,25 +154,33 @@ Public Class WeighingTests
         End Using
     End Sub
 
+    ''' <summary>A form about to start a run on COM3 (card version 3.1193, no weight), its port open
+    ''' to a board played by the shell script given (its link handed back in board).</summary>
+    Private Shared Function NewStartForm(ByVal sBoardScript As String, ByRef board As BoardLink) As FrmELRELIO_WIM_AXLES
+        File.WriteAllText("board.sh", sBoardScript)
+        board = New BoardLink(3, "", "bash " & Path.Combine(CurDir(), "board.sh"))
+        Dim frm As FrmELRELIO_WIM_AXLES = NewForm("3", "3", "2")
+        SetField(frm, "fCard_version", 3.1193F)
+        Ctl(frm, "DLED_CurWGT").Text = "0"
+        m_CommPort = New COMport_DirectUSB
+        m_CommPort.Open(3, iBaudRateCur, 8, COMport_DirectUSB.DataParity.Parity_None, COMport_DirectUSB.DataStopBit.StopBit_1, 4096)
+        Return frm
+    End Function
+
     <Fact>
     Public Sub ShortReplyToStartIsNotTakenForWimMode()
-        Dim work As String = NewWorkDir()
-        ' A board whose first answer to "V" is short ("OK"), every later one "Wim-mode"; "(" echoed.
-        File.WriteAllText("board.sh", "n=0; while IFS= read -r -n1 -d '' c; do case ""$c"" in V) n=$((n+1)); " &
-                          "if [ $n -lt 2 ]; then printf 'OK\r'; else printf 'Wim-mode\r\n'; fi;; '(') printf '(';; esac; done")
-        Dim board As New BoardLink(3, "", "bash " & Path.Combine(work, "board.sh"))
+        NewWorkDir()
+        Dim board As BoardLink = Nothing
         Try
-            Dim frm As FrmELRELIO_WIM_AXLES = NewForm("3", "3", "2")
-            SetField(frm, "fCard_version", 3.1193F)
-            Ctl(frm, "DLED_CurWGT").Text = "0"
-            m_CommPort = New COMport_DirectUSB
-            m_CommPort.Open(3, iBaudRateCur, 8, COMport_DirectUSB.DataParity.Parity_None, COMport_DirectUSB.DataStopBit.StopBit_1, 4096)
+            ' A board whose first answer to "V" is short ("OK"), every later one "Wim-mode"; "(" echoed.
+            Dim frm As FrmELRELIO_WIM_AXLES = NewStartForm("n=0; while IFS= read -r -n1 -d '' c; do case ""$c"" in V) n=$((n+1)); " &
+                "if [ $n -lt 2 ]; then printf 'OK\r'; else printf 'Wim-mode\r\n'; fi;; '(') printf '(';; esac; done", board)
             CallPrivate(frm, "DoStartTrain")
             ' Start is asked again and the run starts in Wim-mode.
             Assert.Equal("WIM Wait...", Ctl(frm, "mtrxTrainIsRunnig").Text)
             Assert.Equal("Stop", Ctl(frm, "btnStartEnd_Train").Text)
         Finally
-            board.Dispose()
+            If board IsNot Nothing Then board.Dispose()
             Start_Train_Flag = False
             If m_CommPort IsNot Nothing Then m_CommPort.Close()
         End Try
@@ -184,9 +192,7 @@ Public Class WeighingTests
         ' A board that echoes "(" (get results immediately on) and leaves "V" unanswered; only after
         ' 40 s, so that a start that never gives up still ends the test, does it answer "Wim-mode".
         Dim sLate As String = Path.Combine(work, "late")
-        File.WriteAllText("board.sh", "while IFS= read -r -n1 -d '' c; do case ""$c"" in V) [ -f " & sLate & " ] && " &
-                          "printf 'Wim-mode\r\n';; '(') printf '(';; esac; done")
-        Dim board As New BoardLink(3, "", "bash " & Path.Combine(work, "board.sh"))
+        Dim board As BoardLink = Nothing
         Dim late As New Threading.Timer(Sub() File.WriteAllText(sLate, ""), Nothing, 40000, Threading.Timeout.Infinite)
         ' The limit's message ends the application; the test leaves it by an exception instead.
         Dim answer As New DialogAnswerer("-")
@@ -197,11 +203,8 @@ Public Class WeighingTests
                                  Throw New OperationCanceledException()
                              End Sub
         Try
-            Dim frm As FrmELRELIO_WIM_AXLES = NewForm("3", "3", "2")
-            SetField(frm, "fCard_version", 3.1193F)
-            Ctl(frm, "DLED_CurWGT").Text = "0"
-            m_CommPort = New COMport_DirectUSB
-            m_CommPort.Open(3, iBaudRateCur, 8, COMport_DirectUSB.DataParity.Parity_None, COMport_DirectUSB.DataStopBit.StopBit_1, 4096)
+            Dim frm As FrmELRELIO_WIM_AXLES = NewStartForm("while IFS= read -r -n1 -d '' c; do case ""$c"" in V) [ -f " & sLate & " ] && " &
+                "printf 'Wim-mode\r\n';; '(') printf '(';; esac; done", board)
             Assert.Throws(Of OperationCanceledException)(Sub() CallPrivate(frm, "DoStartTrain"))
             Assert.StartsWith("Board does not respond to Wim-mode.", answer.AllText())
         Finally
@@ -211,7 +214,7 @@ Public Class WeighingTests
             For Each f As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType().Name = "MessageBoxForm").ToList()
                 f.Close()
             Next
-            board.Dispose()
+            If board IsNot Nothing Then board.Dispose()
             Start_Train_Flag = False
             If m_CommPort IsNot Nothing Then m_CommPort.Close()
         End Try
