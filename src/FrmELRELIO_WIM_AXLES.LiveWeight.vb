@@ -23,15 +23,15 @@ Partial Public Class FrmELRELIO_WIM_AXLES
     Private Sub do_A2D_WGT()
         Dim iTicksImAlive As Integer = 0
         Dim A2D_WGT_Error As Integer
-        Dim iTimeCounterCOMouts As Integer
-        Dim ri As Double
+        Dim iBytesRead As Integer
+        Dim dStability As Double
         Dim iTicks As Integer
         Dim iCounter As Int64
         Dim iComRv As Integer
         Dim szA2DWgt As String
         Dim szTemp As String
         Dim iAxleDivider, iAxleNdx As Integer
-        Dim iCommaIdx As Integer, sAxleNum, sAxleValue As String
+        Dim iFirstSpaceIdx As Integer, sAxleNum, sCorrectedAxleString As String
         Dim iSpace, iPos As Integer
         Dim sAxleString As String
         Dim sNewAxleString As String
@@ -39,11 +39,11 @@ Partial Public Class FrmELRELIO_WIM_AXLES
         Dim iSpacePos As Integer
         Dim sAxleStringnew As String
 
-        Dim sAxleValueNew As String
+        Dim sWgtSpeedDistance As String
         Dim iAxlesRead As Integer = 0
         Dim sAxleValueRead As String
         Dim iCounterWriteCOMouts As Integer
-        Dim sCOMWriteError As String
+        Dim sLastA2DWgt As String
 
 
         Try
@@ -107,13 +107,13 @@ Partial Public Class FrmELRELIO_WIM_AXLES
 
                                 'FORMAT AXLE STRINGS
                                 sNewAxleString = sAxleStringnew
-                                iCommaIdx = sAxleStringnew.IndexOf(" ")
-                                If iCommaIdx >= 0 Then
+                                iFirstSpaceIdx = sAxleStringnew.IndexOf(" ")
+                                If iFirstSpaceIdx >= 0 Then
                                     '#5 60 000000
 
-                                    sNewAxleValue = sAxleStringnew.Substring(iCommaIdx).Trim
-                                    sAxleNum = sAxleStringnew.Substring(0, iCommaIdx)
-                                    sAxleValueNew = sNewAxleValue
+                                    sNewAxleValue = sAxleStringnew.Substring(iFirstSpaceIdx).Trim
+                                    sAxleNum = sAxleStringnew.Substring(0, iFirstSpaceIdx)
+                                    sWgtSpeedDistance = sNewAxleValue
 
                                     ' The text after "#" is converted to Integer, so "#5" gives 5.
                                     ' A non-numeric suffix throws, and the catch below drops the
@@ -160,7 +160,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
                                             ' resolution step.
                                             sfAxleWGT = fCurrDirectionFactor * CDbl(sNewAxleValue)
 
-                                            fSpeed2WgtCorectionFactor = GetfSpeed2WgtCorectionFactor(sAxleValueNew)    ' and get actual unit id sAxleValueNew
+                                            fSpeed2WgtCorectionFactor = GetfSpeed2WgtCorectionFactor(sWgtSpeedDistance)    ' and get actual unit id sWgtSpeedDistance
 
                                             sfAxleWGT = fSpeed2WgtCorectionFactor * sfAxleWGT
 
@@ -199,8 +199,8 @@ Partial Public Class FrmELRELIO_WIM_AXLES
                                             ' Only the weight field, the first match after the axle
                                             ' number, is replaced; the same digits in the speed or
                                             ' distance stay.
-                                            Dim iValuePos As Integer = sNewAxleString.IndexOf(sNewAxleValue, iCommaIdx)
-                                            sAxleValue = sNewAxleString.Remove(iValuePos, sNewAxleValue.Length).Insert(iValuePos, sWeigth)
+                                            Dim iValuePos As Integer = sNewAxleString.IndexOf(sNewAxleValue, iFirstSpaceIdx)
+                                            sCorrectedAxleString = sNewAxleString.Remove(iValuePos, sNewAxleValue.Length).Insert(iValuePos, sWeigth)
                                             ' Any pending text in mmGlobalAxleString goes into the
                                             ' list once, before this axle, and is then cleared.
                                             If (mmGlobalAxleString <> "") Then
@@ -209,7 +209,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
                                             Else
                                                 'Nothing to do!!!
                                             End If
-                                            TotalString = TotalString & sAxleValue
+                                            TotalString = TotalString & sCorrectedAxleString
 
                                             DT_TrainEnd = Date.Now
 
@@ -281,7 +281,7 @@ dont_Read_new_Axle_First:
                         iTicksImAlive = GetTickCount()
 
 
-                        iTimeCounterCOMouts = 0
+                        iBytesRead = 0
 
                         Try
                             If Virtual_ELRELIO_Flag Then
@@ -292,8 +292,8 @@ dont_Read_new_Axle_First:
                                 ' as a non-numeric reply below.
                                 szA2DWgt = ""
                                 m_CommPort.WriteCOM("<")
-                                iTimeCounterCOMouts = m_CommPort.ReadCOM(8)
-                                If (iTimeCounterCOMouts > 0) Then
+                                iBytesRead = m_CommPort.ReadCOM(8)
+                                If (iBytesRead > 0) Then
                                     szA2DWgt = m_CommPort.InputStreamString
                                 End If
                             End If
@@ -332,7 +332,7 @@ dont_Read_new_Axle_First:
                             End If
                             A2D_WGT_Error = 2
                         End Try
-                        sCOMWriteError = szA2DWgt
+                        sLastA2DWgt = szA2DWgt
                         If IsNumeric2(szA2DWgt) = True Then
                             NotNumberCounter = 0
                             ' One pass in five updates the stability text, stores Cur_A2D and may
@@ -344,9 +344,9 @@ dont_Read_new_Axle_First:
                                 ' a spread of 2^24/1000 (about 16777 counts) gives 100 × 0.999^30
                                 ' ≈ 97.04%. A zero spread gives exactly 100, which fails the test
                                 ' below, so the label is left unchanged.
-                                ri = 1 - (CDbl((Max_A2D - Min_A2D)) / 2 ^ 24)
-                                ri = 100 * ri ^ 30
-                                If 0 < ri And ri < 100 Then LbLStability.Text = "Stability " & ri.ToString("0.000000") & "%"
+                                dStability = 1 - (CDbl((Max_A2D - Min_A2D)) / 2 ^ 24)
+                                dStability = 100 * dStability ^ 30
+                                If 0 < dStability And dStability < 100 Then LbLStability.Text = "Stability " & dStability.ToString("0.000000") & "%"
 
                                 Stability_Flag = False
                             Else
@@ -401,11 +401,9 @@ dont_Do_Outputs:
     ''' application. Any other error only calls Activate485_adress.
     ''' </summary>
     Private Sub CommunicationTest(ByVal exp As Exception)
-        Dim sTemp As String
         Dim iPos As Integer
-        sTemp = exp.Message
 
-        iPos = sTemp.IndexOf("rite Error - Bytes Written ")
+        iPos = exp.Message.IndexOf("rite Error - Bytes Written ")
         If iPos > 0 Then
             MessageBox.Show("Card not connected", "Attention!!!", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End
@@ -489,18 +487,17 @@ dont_Do_Outputs:
     ''' </summary>
     Private Sub Read_Wim_Parameters()
 
-        Dim sl_Tmp As String
+        Dim sResolutionFormat As String
         Dim Result As String
         Dim Filter1Err As Boolean
         Dim Filter2Err As Boolean
         Dim DecimatorErr As Boolean
-        Dim iUnit As String
+        Dim sReply As String
         Dim sResolutionCalib As String
         Dim sResolution As String
         Dim iVar As Integer
         Dim f_AutoZeroAct As Single
-        Dim bTmp As String
-        Dim e As Color
+        Dim sWriteReply As String
         ' Cleared here. At the end, the Save to Board button is enabled only if this ended up
         ' True.
         Is_Default_Value = False
@@ -509,25 +506,25 @@ dont_Do_Outputs:
             'Emulator mode
         Else
             System.Threading.Thread.Sleep(100)
-            Read_ELRELIO_WIM("R2" & vbCr, LBLWork, "0", iUnit, "1")
+            Read_ELRELIO_WIM("R2" & vbCr, LBLWork, "0", sReply, "1")
 
-            If IsNumeric2(iUnit) Then
+            If IsNumeric2(sReply) Then
                 Try
-                    fResponse = Convert.ToSingle(iUnit)
+                    fResponse = Convert.ToSingle(sReply)
                     ' The unit index must lie in 0..Items.Count−1, otherwise 0 is used. Example:
                     ' with 3 units, a reply of "5" selects unit 0.
                     If 0.0 <= fResponse And fResponse < Cbx_Unit.Items.Count Then
                     Else
-                        iUnit = 0
+                        sReply = 0
                     End If
                 Catch exp As Exception
                     ' A conversion failure is logged and then ends the application.
                     AppendLogFile("Read_Wim_Parameters", "ex ", exp.Message)
-                    iUnit = 0
+                    sReply = 0
                     End
                 End Try
-                AppendLogFile("Read_Wim_Parameters", "Unit ", "---" & iUnit)
-                Cbx_Unit.Text = Cbx_Unit.Items(CInt(iUnit))
+                AppendLogFile("Read_Wim_Parameters", "Unit ", "---" & sReply)
+                Cbx_Unit.Text = Cbx_Unit.Items(CInt(sReply))
                 Unit_Text = Cbx_Unit.Text
 
                 LbLUnit_AutoZeroMax.Text = Cbx_Unit.Text
@@ -538,7 +535,7 @@ dont_Do_Outputs:
             Else
                 ' A non-numeric unit reply always ends the application, with a busy message when
                 ' it contains "Cow".
-                If iUnit.IndexOf("Cow") >= 0 Then
+                If sReply.IndexOf("Cow") >= 0 Then
                     MessageBox.Show("Card is buzy in Cow-mode", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Else
                     MessageBox.Show("Unknown unit :( ", "Error ", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -547,10 +544,10 @@ dont_Do_Outputs:
                 End
             End If
             Init_Resolution()
-            Read_ELRELIO_WIM("R5" & vbCr, LBLWork, "00", iUnit, "11") 'Resolution
-            If IsNumeric2(iUnit) Then
+            Read_ELRELIO_WIM("R5" & vbCr, LBLWork, "00", sReply, "11") 'Resolution
+            If IsNumeric2(sReply) Then
                 Try
-                    fResponse = Convert.ToSingle(iUnit)
+                    fResponse = Convert.ToSingle(sReply)
                     If fResponse >= 0 And fResponse <= 17 Then
                     Else
                         fResponse = CSng("11")
@@ -565,51 +562,49 @@ dont_Do_Outputs:
             sResolutionCalib = ResolutionCalib(fResponse)
             fResolution = CSng(sResolutionCalib)
             If IsNumeric2(sResolutionCalib) Then
-                Dim resTmp As Single
-                resTmp = Convert.ToSingle(sResolutionCalib)
                 ' The display format is built from the resolution text. "0.05" becomes "0.00" and
                 ' "0.5" becomes "0.0", while 1 or more gives "0" with no decimals.
-                If resTmp < 1 Then
-                    sl_Tmp = sResolutionCalib.Substring(0, sResolutionCalib.Length - 1) & "0"
+                If Convert.ToSingle(sResolutionCalib) < 1 Then
+                    sResolutionFormat = sResolutionCalib.Substring(0, sResolutionCalib.Length - 1) & "0"
                 Else
-                    sl_Tmp = "0"
+                    sResolutionFormat = "0"
                 End If
-                ' sl_Tmp is also passed below as the format for the auto-zero limits and
+                ' sResolutionFormat is also passed below as the format for the auto-zero limits and
                 ' threshold.
-                gsCurResolutionFormat = sl_Tmp
+                gsCurResolutionFormat = sResolutionFormat
                 toolTip1.SetToolTip(DLED_CurWGT, "Weight Resolution = " & sResolutionCalib)
             End If
-            AppendLogFile("Read_Wim_Parameters", "Resolution ", "---" & iUnit)
+            AppendLogFile("Read_Wim_Parameters", "Resolution ", "---" & sReply)
             '=============================================Filter1
-            Read_ELRELIO_WIM("R23" & vbCr, txtFilter1, "0", iUnit, cD_CowSamplingRate)
-            AppendLogFile("Read_Wim_Parameters", "Filter1 ", "---" & iUnit)
+            Read_ELRELIO_WIM("R23" & vbCr, txtFilter1, "0", sReply, cD_CowSamplingRate)
+            AppendLogFile("Read_Wim_Parameters", "Filter1 ", "---" & sReply)
             ' Filter values are checked against 2..ciFilter_Max (256). The decimator below is
             ' checked against 1..ciDecimatorMax (1000).
-            Filter1Err = Read_Filters_Test(iFilter1, 2, ciFilter_Max, iUnit)
+            Filter1Err = Read_Filters_Test(iFilter1, ciFilter_Min, ciFilter_Max, sReply)
 
             LbLFilter1_Text = "Filter1:"
             LbLFilter1D_Text = iFilter1
             txtFilter1.Text = iFilter1
 
             '=============================================Filter2
-            Read_ELRELIO_WIM("R24" & vbCr, txtFilter2, "0", iUnit, cD_CowSamplingRate)
-            AppendLogFile("Read_Wim_Parameters", "Filter2 ", "---" & iUnit)
-            Filter2Err = Read_Filters_Test(iFilter2, 2, ciFilter_Max, iUnit)
+            Read_ELRELIO_WIM("R24" & vbCr, txtFilter2, "0", sReply, cD_CowSamplingRate)
+            AppendLogFile("Read_Wim_Parameters", "Filter2 ", "---" & sReply)
+            Filter2Err = Read_Filters_Test(iFilter2, ciFilter_Min, ciFilter_Max, sReply)
 
             LbLFilter2_Text = "Filter2:  "
             LbLFilter2D_Text = iFilter2
             txtFilter2.Text = iFilter2
             '=============================================Decimator
-            Read_ELRELIO_WIM("R25" & vbCr, txtDecimator, "0", iUnit, cD_CowSamplingRate)
-            AppendLogFile("Read_Wim_Parameters", "Decimator ", "---" & iUnit)
-            DecimatorErr = Read_Filters_Test(iDecimator, 1, ciDecimatorMax, iUnit)
+            Read_ELRELIO_WIM("R25" & vbCr, txtDecimator, "0", sReply, cD_CowSamplingRate)
+            AppendLogFile("Read_Wim_Parameters", "Decimator ", "---" & sReply)
+            DecimatorErr = Read_Filters_Test(iDecimator, ciDecimatorMin, ciDecimatorMax, sReply)
 
             lblDecimator_Text = "Decimator:"
             lblDecimatorD_Text = iDecimator
             txtDecimator.Text = iDecimator
 
             '=========================Read DeviceStatusRegister40
-            Read_ELRELIO_WIM("R1040" & vbCr, LBLWork, "0", iUnit, "5")
+            Read_ELRELIO_WIM("R1040" & vbCr, LBLWork, "0", sReply, "5")
 
             ' Register 40 goes through LBLWork's text and an implicit Integer conversion.
             i_WIM_PARAM40_D = LBLWork.Text
@@ -625,9 +620,8 @@ dont_Do_Outputs:
             End If
             i_Resultsimmediatelly = txt_Resultsimmediatelly
 
-            e = LBLWork.BackColor
             ' The checkbox takes LBLWork's colours only when LBLWork is yellow.
-            If e.Equals(Color.Yellow) Then
+            If LBLWork.BackColor.Equals(Color.Yellow) Then
                 ChkGetResultsimmediately.BackColor = LBLWork.BackColor
                 ChkGetResultsimmediately.ForeColor = LBLWork.ForeColor
             Else
@@ -653,8 +647,7 @@ dont_Do_Outputs:
             End If
             i_With_PC = txt_With_PC
             ChkWithPC.BackColor = Me.BackColor
-            e = LBLWork.BackColor
-            If e.Equals(Color.Yellow) Then
+            If LBLWork.BackColor.Equals(Color.Yellow) Then
                 ChkWithPC.BackColor = LBLWork.BackColor
                 ChkWithPC.ForeColor = LBLWork.ForeColor
             Else
@@ -663,7 +656,7 @@ dont_Do_Outputs:
             End If
 
 
-            Read_ELRELIO_WIM("R1047" & vbCr, LBLWork, "0", iUnit, "1")
+            Read_ELRELIO_WIM("R1047" & vbCr, LBLWork, "0", sReply, "1")
             i_AutoZeroAct = LBLWork.Text
             txt_AutoZeroAct = i_AutoZeroAct
             If LBLWork.Text = "1" Then
@@ -682,13 +675,12 @@ dont_Do_Outputs:
                 Else
                     '-----------
 
-                    Write_ELRELIO_WIM("W1047" & vbCr & "0" & vbCr, LBLWork, "0", bTmp)
+                    Write_ELRELIO_WIM("W1047" & vbCr & "0" & vbCr, LBLWork, "0", sWriteReply)
                     System.Threading.Thread.Sleep(200)
                 End If
             End If
             i_AutoTareAct = txt_AutoTareAct
-            e = LBLWork.BackColor
-            If e.Equals(Color.Yellow) Then
+            If LBLWork.BackColor.Equals(Color.Yellow) Then
                 chkAutoZeroAct.BackColor = GrAutoZero.BackColor
                 chkAutoZeroAct.ForeColor = LBLWork.ForeColor
             Else
@@ -698,25 +690,25 @@ dont_Do_Outputs:
 
 
 
-            Read_ELRELIO_WIM("R1050" & vbCr, txtAutoZero_TimeLimit, "0", iUnit, "4")
+            Read_ELRELIO_WIM("R1050" & vbCr, txtAutoZero_TimeLimit, "0", sReply, "4")
 
-            Read_ELRELIO_WIM("R1048" & vbCr, txtAutoZeroMin, sl_Tmp, iUnit, "-10")
+            Read_ELRELIO_WIM("R1048" & vbCr, txtAutoZeroMin, sResolutionFormat, sReply, "-10")
 
-            Read_ELRELIO_WIM("R1049" & vbCr, txtAutoZeroMax, sl_Tmp, iUnit, "15")
+            Read_ELRELIO_WIM("R1049" & vbCr, txtAutoZeroMax, sResolutionFormat, sReply, "15")
 
             '-----------
-            Read_ELRELIO_WIM("R1042" & vbCr, txtThreshold, sl_Tmp, iUnit, "105")
+            Read_ELRELIO_WIM("R1042" & vbCr, txtThreshold, sResolutionFormat, sReply, "105")
 
-            Read_ELRELIO_WIM("R1041" & vbCr, LBLWork, "0.0", iUnit, "0")
+            Read_ELRELIO_WIM("R1041" & vbCr, LBLWork, "0.0", sReply, "0")
 
 
             ' A non-zero numeric reply from register 1041 is overwritten on the card with 0.
-            If IsNumeric2(iUnit) Then
-                If iUnit <> "0" Then
-                    Write_ELRELIO_WIM("W1041" & vbCr & "0" & vbCr, LBLWork, "0", iUnit)
+            If IsNumeric2(sReply) Then
+                If sReply <> "0" Then
+                    Write_ELRELIO_WIM("W1041" & vbCr & "0" & vbCr, LBLWork, "0", sReply)
                     f_AutoZeroAct = 0
                 Else
-                    f_AutoZeroAct = Convert.ToSingle(iUnit)
+                    f_AutoZeroAct = Convert.ToSingle(sReply)
                 End If
             End If
             '-----------
