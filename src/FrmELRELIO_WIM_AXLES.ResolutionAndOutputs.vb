@@ -63,7 +63,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
     Private Function Get_WeightInReosolutionFormat(ByVal Strain As Single, ByVal ResolutionIndex As Byte) As String
         ' here we have ResolutionIndex in the Internal View mode (from 0.002..."to "0.5)
 
-        Dim strResolution, strFormat As String
+        Dim strResolution, strFinalResolution As String
         Dim bytDecimal As Byte
 
         Dim strLastDigits, strNewFormat, strIndexDecimal As String 'for display
@@ -72,17 +72,17 @@ Partial Public Class FrmELRELIO_WIM_AXLES
         GetFinalResolution(ResolutionIndex, strResolution)
         strIndexDecimal = GetDecimals(ResolutionIndex)
         '***** 2. Get the new Resolution and the new Format for the displaying 
-        GetNewFormat(strIndexDecimal, strResolution, bytDecimal, strFormat, strNewFormat, strLastDigits)
+        GetNewFormat(strIndexDecimal, strResolution, bytDecimal, strFinalResolution, strNewFormat, strLastDigits)
 
         '***** 3. Get the int Final Strain with the new strResolution to send to the board
-        GetFinalStrain(Strain, strIndexDecimal, bytDecimal, strFormat, strLastDigits, strNewFormat, Get_WeightInReosolutionFormat)
+        GetFinalStrain(Strain, strIndexDecimal, bytDecimal, strFinalResolution, strLastDigits, strNewFormat, Get_WeightInReosolutionFormat)
     End Function
 
     ' internal format in 0.001 always 
     Private Sub GetFinalStrain(ByVal sngStrain As Single, ByVal StartDecimal As Byte, ByVal FinalDecimal As Byte, ByVal strFinalResolution As String, ByVal lastDigits As String, ByVal NewFormat As String, ByRef strFinalStrain As String)
 
         Dim bytLastDigit As Byte
-        Dim strLastDigit, strFinalDigit As String 'String
+        Dim strLastDigit, strHalfResolution As String 'String
         Dim Extra_digit As Single
         Dim NewValue As Single
         Dim Result1, dTmp, Value0, ValueP1, ValueP2, LeftDiff1, LeftDiff2 As Single
@@ -132,14 +132,14 @@ Partial Public Class FrmELRELIO_WIM_AXLES
                 ' check if odd or even
                 If (bytLastDigit Mod 2) <> 0 Then 'set to the medium value
                     'Odd
-                    strFinalDigit = CStr(Val(strFinalResolution) / 2)
+                    strHalfResolution = CStr(Val(strFinalResolution) / 2)
                     'check if it is :
                     '        --------*----|-------...    ...----------|--------*--...    ...
                     '      Pavg              Pv   StrainPV                                PV-1
                     If Result1 < sngStrain Then
-                        Result1 = Result1 + CDbl(strFinalDigit)
+                        Result1 = Result1 + CDbl(strHalfResolution)
                     Else
-                        Result1 = Result1 - CDbl(strFinalDigit)
+                        Result1 = Result1 - CDbl(strHalfResolution)
                     End If
                 End If
 
@@ -186,8 +186,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
                     End If
                 End If
 
-                Extra_digit_as_STR = Format(NewValue, NewFormat)
-                strFinalStrain = Extra_digit_as_STR & lastDigits
+                strFinalStrain = Format(NewValue, NewFormat) & lastDigits
 
             Case Else
         End Select
@@ -319,13 +318,11 @@ Partial Public Class FrmELRELIO_WIM_AXLES
         End If
 
         ' prepare final resolution(can be "0.00000" format)  for sending to board
-        Dim strDecimals As String
         If Len(FinalResolution) > 1 Then
             If Mid(FinalResolution, 2, 1) = "." Then
                 ' The pattern has one zero per remaining decimal. For example, FinalDecimal 2
                 ' gives "0.00"; a one-character resolution gives "0".
-                strDecimals = New String("0"c, FinalDecimal)
-                FinalFormat = "0." & strDecimals
+                FinalFormat = "0." & New String("0"c, FinalDecimal)
             End If
         Else
             FinalFormat = "0"
@@ -355,7 +352,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
     End Sub
 
     Private Sub Do_Board_Reset(ByVal NewBaudRate As Integer)
-        Dim Cur_Baud_RateIndex As Integer
+        Dim iStep As Integer
 
         System.Threading.Thread.Sleep(200)
         ProgressBar1.Value = 5
@@ -372,12 +369,12 @@ Partial Public Class FrmELRELIO_WIM_AXLES
         ' About 9 seconds in 100 ms steps. At step 40, after the card has had about 4 seconds to
         ' restart, the port is reopened at the new baud rate. An exception in any step is ignored,
         ' so the loop always runs to the end.
-        For Cur_Baud_RateIndex = 1 To 90
+        For iStep = 1 To 90
             Try
                 System.Threading.Thread.Sleep(100)
                 Application.DoEvents()
-                ProgressBar1.Value = Cur_Baud_RateIndex
-                If Cur_Baud_RateIndex = 40 Then
+                ProgressBar1.Value = iStep
+                If iStep = 40 Then
 
                     '1 Close com port
                     m_CommPort.Close()
@@ -392,7 +389,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
             Catch ex As Exception
 
             End Try
-        Next Cur_Baud_RateIndex
+        Next iStep
 
         ProgressBar1.Value = ProgressBar1.Maximum
 
@@ -525,17 +522,17 @@ Partial Public Class FrmELRELIO_WIM_AXLES
     End Sub
 
     Private Sub Read_RS_485_address()
-        Dim Acutual_COM_connection_Limits As String
+        Dim sAddressReply As String
         Dim temp_addr As Double
         Dim temp_min, temp_max As Double
 
 
-        Read_ELRELIO_WIM(cR_RS485_address, txtRS485address, "0", Acutual_COM_connection_Limits, "0")
+        Read_ELRELIO_WIM(cR_RS485_address, txtRS485address, "0", sAddressReply, "0")
 
         ' An address outside i_RS485_address_Min..Max is replaced by 0 (addressing off). The 0 is
         ' written back to the card, followed by a 200 ms pause.
-        If (IsNumeric2(Acutual_COM_connection_Limits)) Then 'there is range "5-48"
-            temp_addr = CDbl(Acutual_COM_connection_Limits)
+        If (IsNumeric2(sAddressReply)) Then 'there is range "5-48"
+            temp_addr = CDbl(sAddressReply)
             temp_min = CDbl(i_RS485_address_Min)
             temp_max = CDbl(i_RS485_address_Max)
 
@@ -543,7 +540,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
                 i_RS485_address = 0
                 ChkRS485address.CheckState = CheckState.Unchecked
                 txtRS485address.Visible = False
-                Write_ELRELIO_WIM("W301" & vbCr & "0" & vbCr, LBLWork, "0", Acutual_COM_connection_Limits)
+                Write_ELRELIO_WIM("W301" & vbCr & "0" & vbCr, LBLWork, "0", sAddressReply)
                 System.Threading.Thread.Sleep(200)
             Else
                 ChkRS485address.CheckState = CheckState.Checked
@@ -586,8 +583,8 @@ Partial Public Class FrmELRELIO_WIM_AXLES
 
     Private Sub SaveNew_RS_485_address()
 
-        Dim temp_convert As String
-        Write_ELRELIO_WIM(cW_RS485_address, txtRS485address, "0", temp_convert)
+        Dim sReply As String
+        Write_ELRELIO_WIM(cW_RS485_address, txtRS485address, "0", sReply)
 
 
     End Sub
@@ -615,10 +612,10 @@ Partial Public Class FrmELRELIO_WIM_AXLES
                 ' iCnt is raised here and again when no "OK" arrives, so at most three probes are
                 ' sent before False.
                 iCnt += 1
-                Dim iln As Integer
+                Dim iBytesRead As Integer
                 Dim s As String
                 Try
-                    iln = m_CommPort.ReadCOM(220)
+                    iBytesRead = m_CommPort.ReadCOM(220)
                     s = m_CommPort.InputStreamString
                     ' "-mode" anywhere after the first character means success. Any read failure
                     ' is also treated as success.
@@ -673,7 +670,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
         'from commPortData Or register into the board
         ' Input like:  wt5  hu: 01 00002     "[ms]:005 00056 00097 
 
-        Dim x As Single, iStrNumberPosiInReply, i_CW_result_length As Short
+        Dim fWGT As Single, iStrNumberPosiInReply, i_CW_result_length As Short
 
         Dim sts As String
         Dim sWGT As String, temp_WGT_Y_string As String, temp_WGT_STATE As String, temp_WGT_Y As String
@@ -697,11 +694,11 @@ Partial Public Class FrmELRELIO_WIM_AXLES
                 AppendLogFile("ExtracyWgt()", CW_result, " --- ")
             End If
 
-            x = CSng(sWGT)
+            fWGT = CSng(sWGT)
         Catch ex As Exception
             AppendLogFile("ExtracyWgt()", "exMsg", ex.Message)
         End Try
-        Return x
+        Return fWGT
 
     End Function
 
@@ -752,9 +749,9 @@ Partial Public Class FrmELRELIO_WIM_AXLES
         Dim In_ByteCount As Integer
         Dim s As String
         Dim sAxles As String = ""
-        Dim temp As String
+        Dim sAxleLine As String
         Dim sAxel As String
-        Dim Axle_Index, ECRflagPos, OK_ind, ua As Integer
+        Dim Axle_Index, ECRflagPos, FoundPos, ua As Integer
 
         ' The loop ends only on a complete "#" record, a "Too fast" reply or a read exception. A
         ' read timeout therefore returns "".
@@ -778,15 +775,15 @@ Partial Public Class FrmELRELIO_WIM_AXLES
                             sAxles += s
                             Exit Try
                         End If
-                        ECRflagPos = mGlobalAxleString.IndexOf(Chr(10), Axle_Index)
+                        ECRflagPos = mGlobalAxleString.IndexOf(ControlChars.Lf, Axle_Index)
                         ' the axle line is not complete yet: read more
                         If ECRflagPos < Axle_Index Then Continue Do
                         sAxel = mGlobalAxleString.Substring(Axle_Index + 1).Trim(" "c) 'remove first > to avoid the second > detection 
 
                         ' For hi-speed version check
-                        OK_ind = sAxel.IndexOf(" ")
-                        If OK_ind > 0 Then
-                            sAxel = sAxel.Substring(0, OK_ind)
+                        FoundPos = sAxel.IndexOf(" ")
+                        If FoundPos > 0 Then
+                            sAxel = sAxel.Substring(0, FoundPos)
                             ' Do not check the increase format
                             If IsNumeric2(sAxel) Then
                                 ' Axle numbers must run 1, 2, 3… from the last iCurrentAxle. A
@@ -805,9 +802,9 @@ Partial Public Class FrmELRELIO_WIM_AXLES
                             DoStop()
                         End If
 
-                        ' The length excludes the character before the line feed (the CR), so temp
+                        ' The length excludes the character before the line feed (the CR), so sAxleLine
                         ' is "#…" without its line ending.
-                        temp = mGlobalAxleString.Substring(Axle_Index, ECRflagPos - Axle_Index - 1)
+                        sAxleLine = mGlobalAxleString.Substring(Axle_Index, ECRflagPos - Axle_Index - 1)
                         mGlobalAxleString = mGlobalAxleString.Substring(ECRflagPos + 1)
 
                         ' When the record just cut was the last buffered text, the loop ends
@@ -817,15 +814,15 @@ Partial Public Class FrmELRELIO_WIM_AXLES
                             Exit While
                         Else
                             ' always add Cr Lf at the end of Axle_String
-                            mmGlobalAxleString += "#" & temp.Substring(1).Trim(" "c) & vbCrLf
+                            mmGlobalAxleString += "#" & sAxleLine.Substring(1).Trim(" "c) & vbCrLf
                         End If
 
                         ' Check some error with reply
-                        Do_STRU_axleRT_from_AxleString(temp, iCurrentAxle + 1)
+                        Do_STRU_axleRT_from_AxleString(sAxleLine, iCurrentAxle + 1)
 
                     End While 'for many #
 
-                    sAxles = temp
+                    sAxles = sAxleLine
 
                 Catch ex As Exception
                     AppendLogFile("Get_Axle_String()", "exMsg", ex.Message)
@@ -835,8 +832,8 @@ Partial Public Class FrmELRELIO_WIM_AXLES
                 ' this is not complete axle
                 Axle_Index = sAxles.IndexOf("#")
                 If Axle_Index >= 0 Then
-                    temp = "#" & sAxles.Substring(Axle_Index + 1).Trim
-                    Get_Axle_String = temp & vbCr & vbLf
+                    sAxleLine = "#" & sAxles.Substring(Axle_Index + 1).Trim
+                    Get_Axle_String = sAxleLine & vbCr & vbLf
                     Exit Do
 
                 End If
@@ -844,10 +841,10 @@ Partial Public Class FrmELRELIO_WIM_AXLES
 
                 ' A "Too fast" reply is logged and returned with the text gathered so far, without
                 ' waiting for a record.
-                OK_ind = s.IndexOf("Too fast")
-                If OK_ind >= 0 Then
+                FoundPos = s.IndexOf("Too fast")
+                If FoundPos >= 0 Then
                     AppendLogFile("Get_Axle_String()", s, " --- ")
-                    sAxles += s.Substring(OK_ind + 1)
+                    sAxles += s.Substring(FoundPos + 1)
                     Get_Axle_String = sAxles
                     Exit Do
                 End If
