@@ -154,7 +154,7 @@ Do_Again:
     Public Function Is_ELRELIO_Port(ByVal port As Integer) As Boolean
         Dim BytesRead As Integer
         Dim Card_version_pos As Short
-        Dim CardInFournever_ver As String
+        Dim sDetected_Tail As String
         Dim sFirstChar As String
 
 ' Jumping back here resets TimeoutCounter, so every new baud rate starts with a fresh count of
@@ -184,7 +184,7 @@ BackAddress0_RS485:
                             GoTo skip_set_USB2SCI_address
                         Else
                             If F_SEL_RS485Address Is Nothing Then
-                                Dim i As Integer = F_SEL_PRT.Scan_RS_485_Address()
+                                F_SEL_PRT.Scan_RS_485_Address()
 
                             End If
                         End If
@@ -270,20 +270,20 @@ skip_set_USB2SCI_address:
                 ' & " (detected: X)". A match at position 0 is handled as not found.
                 If Caption_defined_Flag = False Then
                     Dim sOld_Caption_cur As String
-                    Dim Card_version_ver_posI As Int16
+                    Dim Detected_pos As Int16
                     sOld_Caption_cur = Me.Text
-                    Card_version_ver_posI = sOld_Caption_cur.IndexOf("(detected:")
-                    If sOld_Caption_cur.Length > Card_version_ver_posI Then
-                        If Card_version_ver_posI > 0 Then
-                            CardInFournever_ver = " " & sOld_Caption_cur.Substring(Card_version_ver_posI)
-                            Me.Text = sOld_Caption_cur.Substring(0, Card_version_ver_posI) & cAppVersion & sCard_version
+                    Detected_pos = sOld_Caption_cur.IndexOf("(detected:")
+                    If sOld_Caption_cur.Length > Detected_pos Then
+                        If Detected_pos > 0 Then
+                            sDetected_Tail = " " & sOld_Caption_cur.Substring(Detected_pos)
+                            Me.Text = sOld_Caption_cur.Substring(0, Detected_pos) & cAppVersion & sCard_version
                         Else
                             Me.Text = sOld_Caption_cur & " " & cAppVersion & sCard_version
                         End If
                     Else
                         Me.Text = sOld_Caption_cur & " " & cAppVersion & sCard_version
                     End If
-                    Me.Text = Me.Text & CardInFournever_ver
+                    Me.Text = Me.Text & sDetected_Tail
                     Caption_defined_Flag = True
                 End If
 
@@ -356,13 +356,13 @@ skip_set_USB2SCI_address:
         Dim BytesRead As Integer
         Dim TooManyTimeout_count As Integer = 0
 Open_Port:
-        Dim cnt As Integer
+        Dim NoMarker_count As Integer
         Dim Address_Found_Flag As Boolean = False
         ActivateNewAddress = False
         If NewAddress = 0 Then
             Return True
         Else
-            cnt = 0
+            NoMarker_count = 0
 readAgain:
 
 
@@ -388,8 +388,8 @@ readAgain:
                             Return True
                             Exit Function
                         Else
-                            cnt += 1
-                            If cnt > 5 Then
+                            NoMarker_count += 1
+                            If NoMarker_count > 5 Then
                                 If Command_n_(NewAddress) = 0 Then
                                     Return True
                                 Else
@@ -402,7 +402,7 @@ readAgain:
                     End If
                 Else
                     If sResponse.IndexOf("!" & NewAddress) >= 0 Then 'We have succesfuly activated the new address.
-                        If cnt = 0 Then
+                        If NoMarker_count = 0 Then
                             Return True
                             Exit Function
                         Else
@@ -421,8 +421,8 @@ readAgain:
                             End If
                         Else
 
-                            cnt += 1
-                            If cnt > 5 Then
+                            NoMarker_count += 1
+                            If NoMarker_count > 5 Then
                                 If Command_n_(NewAddress) = 0 Then
                                     Return True
                                 Else
@@ -464,7 +464,7 @@ Skip_loading_param_ASelection:
         Dim ConnectionRetry As Integer = 0
         Dim Wait_1_Addr As Integer = 65 * Wait_Per_Addr
 Open_Port:
-        Dim cnt As Integer = 0
+        Dim BadRead_count As Integer = 0
         Dim RetryCounter As Integer
         Dim iAddr As Integer
         Dim Address_Found_Flag As Boolean
@@ -503,7 +503,7 @@ readAgain:
             Exit Function
         End If
         iAddr = 1
-        Dim t As Integer
+        Dim BytesRead As Integer
         ' Boxes already marked detected are skipped. Each other box takes 12 ms, so up to 768 ms
         ' in all.
         Do
@@ -521,19 +521,17 @@ readAgain:
 
 
         Try
-            t = m_CommPort.ReadCOM(500)
+            BytesRead = m_CommPort.ReadCOM(500)
             InputString = m_CommPort.InputStreamString
 
-            InputString = InputString.Substring(0, t)
+            InputString = InputString.Substring(0, BytesRead)
 
             ' A result of 1 from Exit_From_XXX_mode treats the port as address 0. Any other result
             ' stops.
             If InputString.IndexOf("Catch-mode") >= 0 Then
                 Address_Found_Flag = True
 
-                Dim Ret_From_XXX_Mode As Integer = Exit_From_XXX_mode(InputString, "Catch-mode")
-
-                If Ret_From_XXX_Mode = 1 Then
+                If Exit_From_XXX_mode(InputString, "Catch-mode") = 1 Then
                     SerialPortAddr0_FLag = True
                     Return "RS232adr0"
                 Else
@@ -556,14 +554,14 @@ readAgain:
             End If
 
             sResp = sResp & InputString
-            ' cnt is declared before the retry labels and keeps counting across passes. After
+            ' BadRead_count is declared before the retry labels and keeps counting across passes. After
             ' three reads without a usable reply, Do_NewAtt decides whether to restart at a new
             ' baud rate.
             If sResp = "" Then
-                cnt += 1
-                If cnt > 2 Then
+                BadRead_count += 1
+                If BadRead_count > 2 Then
 
-                    cnt = 0
+                    BadRead_count = 0
                     If Do_NewAtt(Address_Found_Flag) Then
                         GoTo readAgain
                     Else
@@ -586,10 +584,10 @@ readAgain:
                     Return sResp
                     Exit Function
                 Else
-                    cnt += 1
-                    If cnt > 2 Then
+                    BadRead_count += 1
+                    If BadRead_count > 2 Then
 
-                        cnt = 0
+                        BadRead_count = 0
                         If Do_NewAtt(Address_Found_Flag) Then
                             GoTo readAgain
                         Else
@@ -603,10 +601,10 @@ readAgain:
         Catch ex As Exception
             ' Failed reads use the same three-try limit. A baud change is tried only while no
             ' address was found, and the scan gives up at 9600 or below.
-            cnt += 1
-            If cnt > 2 Then
+            BadRead_count += 1
+            If BadRead_count > 2 Then
 
-                cnt = 0
+                BadRead_count = 0
                 If Address_Found_Flag = False Then
                     If Do_New_Baudrate(m_ELRELIOPort) Then
                         If iBaudRateCur <= 9600 Then
@@ -637,7 +635,7 @@ readAgain:
     Public Sub CreateItemsForConMenu()
         Dim AddressIndex As Integer
         Dim ItemIndex As Integer
-        Dim i As Integer = -1
+        Dim CurAddressIndex As Integer = -1
 
         iFirstRS485Address = iFirstRS485Address 'Which ever was the decision in the address selction box.
         iPrev_RS485Address = iFirstRS485Address
@@ -651,18 +649,18 @@ readAgain:
                 MenuItem64(AddressIndex).Index = ItemIndex
                 ItemIndex += 1
                 MenuItem64(AddressIndex).Text = "RS485->" & AddressIndex + 1
-                If AddressIndex + 1 = iFirstRS485Address Then i = AddressIndex
+                If AddressIndex + 1 = iFirstRS485Address Then CurAddressIndex = AddressIndex
                 AddHandler MenuItem64(AddressIndex).Click, AddressOf SelectRS485address_Click
             End If
         Next
 
         'Mask the previous address
-        If i >= 0 And i <= 63 Then
-            MenuItem64(i).Enabled = False
+        If CurAddressIndex >= 0 And CurAddressIndex <= 63 Then
+            MenuItem64(CurAddressIndex).Enabled = False
             ' Checked is always the opposite of Enabled, so the current address shows ticked and
             ' cannot be clicked.
-            MenuItem64(i).Checked = Not MenuItem64(i).Enabled
-            iPrev_RS485Address = i + 1
+            MenuItem64(CurAddressIndex).Checked = Not MenuItem64(CurAddressIndex).Enabled
+            iPrev_RS485Address = CurAddressIndex + 1
         End If
     End Sub
 
@@ -747,9 +745,9 @@ Repeat:
     Private Sub SelectRS485address_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CMenuItem1.Click
 
         Dim iIndex As Integer
-        Dim msg, sAddr As String
+        Dim sItemText, sAddr As String
 
-        msg = sender.text
+        sItemText = sender.text
         sAddr = sender.text
 
         Try
@@ -758,9 +756,9 @@ Repeat:
             ' so the current address stays marked.
             MenuItem64(iPrev_RS485Address - 1).Enabled = True
             MenuItem64(iPrev_RS485Address - 1).Checked = Not MenuItem64(iPrev_RS485Address - 1).Enabled
-            iIndex = msg.IndexOf("RS485->")
+            iIndex = sItemText.IndexOf("RS485->")
             If iIndex >= 0 Then
-                sAddr = msg.Substring(iIndex + 7)
+                sAddr = sItemText.Substring(iIndex + 7)
                 iIndex = sAddr
                 If Not ActivateNewAddress(iIndex) Then
                     sFirstRS485Address = sAddr
@@ -771,10 +769,10 @@ Repeat:
                 Else
                     ' iEnd1_or_Ignore0 is 0 only for the duration of the mode check.
                     iEnd1_or_Ignore0 = 0
-                    Dim B__Unv_OrGen As Integer = Is_theBoard_in_Gen_Mode()
+                    Dim Board_Mode As Integer = Is_theBoard_in_Gen_Mode()
                     iEnd1_or_Ignore0 = 1
                     ' A result of 0 switches the bus back to the previous address.
-                    If B__Unv_OrGen = 0 Then ' The baord is the universla program and it identify itself
+                    If Board_Mode = 0 Then ' The baord is the universla program and it identify itself
                         sFirstRS485Address = sAddr
                         MenuItem64(iPrev_RS485Address - 1).Enabled = False
                         MenuItem64(iPrev_RS485Address - 1).Checked = Not MenuItem64(iPrev_RS485Address - 1).Enabled
@@ -831,7 +829,7 @@ Repeat:
     ''' <summary>
     ''' Does nothing for USB ports other than USB2SCI or for address 0.
     ''' </summary>
-    Private Sub DisableContextMenu(ByVal FT As Boolean)
+    Private Sub DisableContextMenu(ByVal bEnabled As Boolean)
         Dim IX As Integer
 
         If sShortPortName.IndexOf("USB") >= 0 Then
@@ -846,10 +844,10 @@ Repeat:
         For IX = 0 To 63
             If MenuItem64(IX) Is Nothing Then
             Else
-                MenuItem64(IX).Enabled = FT
+                MenuItem64(IX).Enabled = bEnabled
             End If
         Next
-        ' The current address item stays disabled whatever FT is.
+        ' The current address item stays disabled whatever bEnabled is.
         MenuItem64(iFirstRS485Address - 1).Enabled = False
 
     End Sub
