@@ -10,8 +10,8 @@ Partial Public Class FrmELRELIO_WIM_AXLES
     '***************************************************************
     Private Sub SaveToFileLastWim_mode_string()
         '--------------------------------------
-        Dim TW As String
-        Dim TW1 As String
+        Dim sEndMarker As String
+        Dim sAxlesFile As String
         Dim sFile As String
         Dim fnum As Integer
         Dim i As Integer
@@ -58,19 +58,19 @@ Partial Public Class FrmELRELIO_WIM_AXLES
             PrintLine(fnum, s_TimeEnd)
             PrintLine(fnum, cVELLENO_Signature)
 
-            TW = ""
-            TW += "FIIMMM"
-            PrintLine(fnum, TW)
+            sEndMarker = ""
+            sEndMarker += "FIIMMM"
+            PrintLine(fnum, sEndMarker)
             FileClose(fnum)
 
             ' This raw axle text is what Do_Report_String_3 later splits into axles.
             sWimGeneralString_N_W_S_d = TxtGetText.Text
 
-            TW1 = sLastPathAXLES + Path.DirectorySeparatorChar + "Axles_" + GetAutoDateTimeMame(DT_TrainEnd) + ".txt"
+            sAxlesFile = sLastPathAXLES + Path.DirectorySeparatorChar + "Axles_" + GetAutoDateTimeMame(DT_TrainEnd) + ".txt"
             ' File.Copy does not overwrite. If a file for the same end time already exists it
             ' throws, the catch logs it, and the button, status bar and progress bar stay as they
             ' were.
-            File.Copy(sFile, TW1)
+            File.Copy(sFile, sAxlesFile)
 
             btnSaveAs.Enabled = True
 
@@ -84,7 +84,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
 
             ProgressBar1.Visible = False
 
-            StatusBarTrain.Text = "Last " + sRawELRELIO_WIM_TRXXX_report + " was saved to " + TW1
+            StatusBarTrain.Text = "Last " + sRawELRELIO_WIM_TRXXX_report + " was saved to " + sAxlesFile
         Catch ex As Exception
             AppendLogFile("SaveToFileLastWim_mode_string", "ex", "Ex.msg" + ex.Message)
         End Try
@@ -109,7 +109,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
         fnum = FreeFile()
         ' Retries while the file is missing and AutoCorrectionFileTest returns 1. Any other result
         ' moves on with the file still missing, so the open below fails into the catch.
-        While Not File.Exists(sFile) AndAlso AutoCorrectionFileTest(fnum, sFile, csCapLastPart_does_not_exist, 2) = 1
+        While Not File.Exists(sFile) AndAlso AutoCorrectionFileTest(fnum, sFile, csCapLastPart_does_not_exist, ciDo_cbxFile) = cAutoCorrectionFileDefault
         End While
 
         fnum = FreeFile()
@@ -143,7 +143,7 @@ loop1:
                             'read the cN_A
                             cbxComboBox.Items.Add(cN_A)
                         Else
-                            If AutoCorrectionFileTest(fnum, sFile, csCapLastPart_Is_corrupt, 2) = 1 Then GoTo loop1
+                            If AutoCorrectionFileTest(fnum, sFile, csCapLastPart_Is_corrupt, ciDo_cbxFile) = cAutoCorrectionFileDefault Then GoTo loop1
                         End If 'if count = 0
                     Else
                         cbxComboBox.Items.Add(line)
@@ -154,13 +154,13 @@ loop1:
             ' A file that ends before its signature, including an empty one, goes through the same
             ' corruption retry.
             If line <> cVELLENO_Signature Then
-                If AutoCorrectionFileTest(fnum, sFile, csCapLastPart_Is_corrupt, 2) = 1 Then
+                If AutoCorrectionFileTest(fnum, sFile, csCapLastPart_Is_corrupt, ciDo_cbxFile) = cAutoCorrectionFileDefault Then
                     GoTo loop1
                 End If
             End If
 
         Catch ex As Exception
-            If AutoCorrectionFileTest(fnum, sFile, csCapLastPart_Is_corrupt, 2) = 1 Then
+            If AutoCorrectionFileTest(fnum, sFile, csCapLastPart_Is_corrupt, ciDo_cbxFile) = cAutoCorrectionFileDefault Then
                 GoTo loop1
             End If
         End Try
@@ -264,9 +264,7 @@ loop1:
                 ' One Replace pass turns ",,,," only into ",,", so repeat until no double comma is
                 ' left.
                 While True
-                    Dim ico As Integer
-                    ico = sAxleLine.IndexOf(",,")
-                    If ico < 0 Then Exit While
+                    If sAxleLine.IndexOf(",,") < 0 Then Exit While
                     sAxleLine = sAxleLine.Replace(",,", ",")
                 End While
 
@@ -286,14 +284,12 @@ loop1:
             ' With N = 0 this is 0/0 on Single, which gives NaN rather than an exception.
             fTrainSpeed /= N
 
-            Dim j As Integer
-            Dim k As Integer
+            Dim iMiddleAxles As Integer
             Dim iFirstAxle As Integer
-            j = N
             ' Axles left for the middle wagons. Example: N = 20 with 4 locomotive axles and 4 end
-            ' axles gives k = 12, so 3 wagons at axles 5-8, 9-12 and 13-16, and the end of train
+            ' axles gives iMiddleAxles = 12, so 3 wagons at axles 5-8, 9-12 and 13-16, and the end of train
             ' at 17-20.
-            k = j - iLastWagonNumberOfAxles - iLocomotiveNumberOfAxles
+            iMiddleAxles = N - iLastWagonNumberOfAxles - iLocomotiveNumberOfAxles
 
             Dim TotWagonNumber As Integer
 
@@ -301,10 +297,10 @@ loop1:
 
             If Not Is_number_of_Axle_Correct(N) Then Exit Sub
 
-            ' CInt rounds half to even, not down: k = 10 with 4 axles per wagon gives 2.5 and 2
-            ' wagons, while k = 14 gives 3.5 and 4. A zero axles-per-wagon value overflows CInt
+            ' CInt rounds half to even, not down: iMiddleAxles = 10 with 4 axles per wagon gives 2.5 and 2
+            ' wagons, while iMiddleAxles = 14 gives 3.5 and 4. A zero axles-per-wagon value overflows CInt
             ' and lands in the catch.
-            TotWagonNumber = CInt((k) / (NumberOfAxlesPerOneWagon))
+            TotWagonNumber = CInt((iMiddleAxles) / (NumberOfAxlesPerOneWagon))
 
             If iLocomotiveNumberOfAxles < 1 Then
                 TxtResults_Text = "ERROR" + vbNewLine + "Total Wagon Axles > Total Axles number"
@@ -330,14 +326,14 @@ loop1:
             TxtResults_Text += "Locomotive   Gross: " + Kill_L_0(fLoc.ToString(sFormat)) + " " + LbLUnit.Text + vbNewLine
 
             TxtResults_Text += "-----------------------------" + vbNewLine
-            Dim Total_Wagon_Number2 As Integer
+            Dim iWagonNumber As Integer
             Dim iWagonFirstIndex As Integer
             Dim iWagonLastIndex As Integer
-            Dim Loc_CurWagon As Single
+            Dim fCurWagonWgt As Single
 
             iWagonLastIndex = iLocomotiveNumberOfAxles
-            Total_Wagon_Number2 = 0
-            While Total_Wagon_Number2 < TotWagonNumber
+            iWagonNumber = 0
+            While iWagonNumber < TotWagonNumber
                 iWagonFirstIndex = iWagonLastIndex + 1
                 iWagonLastIndex = iWagonFirstIndex + NumberOfAxlesPerOneWagon - 1
                 ' When exactly the end wagon's axles remain from here, this wagon is cut to that
@@ -346,21 +342,21 @@ loop1:
                     iWagonLastIndex = iWagonFirstIndex + iLastWagonNumberOfAxles - 1
                 End If
 
-                Loc_CurWagon = 0
+                fCurWagonWgt = 0
                 ' Stops early, with a log entry, once a wagon would start at axle N - 1 or later.
                 If iWagonFirstIndex + 1 < N Then
-                    Total_Wagon_Number2 += 1
-                    Loc_CurWagon = 0
+                    iWagonNumber += 1
+                    fCurWagonWgt = 0
 
                     For i = iWagonFirstIndex To iWagonLastIndex
                         If i <> STRU_axle(i).OrderNumder Then
                             AppendLogFile("Do_Report_String_3()", "i <> STRU_axle(i).OrderNumder", "   i= " + CStr(i) + "   STRU1=" + CStr(STRU_axle(i).OrderNumder))
                         End If
-                        Loc_CurWagon += STRU_axle(i).Weight
+                        fCurWagonWgt += STRU_axle(i).Weight
                     Next
 
-                    TxtResults_Text += "Wagon #" + Total_Wagon_Number2.ToString("000")
-                    TxtResults_Text += "   Gross: " + Kill_L_0(Loc_CurWagon.ToString(sFormat)) + " " + LbLUnit.Text + vbNewLine
+                    TxtResults_Text += "Wagon #" + iWagonNumber.ToString("000")
+                    TxtResults_Text += "   Gross: " + Kill_L_0(fCurWagonWgt.ToString(sFormat)) + " " + LbLUnit.Text + vbNewLine
                 Else
                     AppendLogFile("Do_Report_String_3(L)", "WagonFirstIndex + 1 < N", "WagonFirstIndex=" + CStr(iWagonFirstIndex) + "  N= " + CStr(N))
                     Exit While
@@ -412,16 +408,14 @@ loop1:
     End Sub
 
     '---------------------------------------------------------------
-    Private Function SetLeft0(ByVal i As Integer) As String
+    Private Function SetLeft0(ByVal iNumber As Integer) As String
         '----------------------------------------------
-        If i > 100 Then
-            Return i.ToString()
+        If iNumber > 100 Then
+            Return iNumber.ToString()
         Else
-            Dim sTemp As String
             ' Adding 100 and dropping the first digit pads to two digits: 7 gives "107" and then
             ' "07", 45 gives "145" and then "45".
-            sTemp = (100 + i).ToString()
-            Return sTemp.Substring(1)
+            Return (100 + iNumber).ToString().Substring(1)
         End If
     End Function
 
@@ -435,8 +429,8 @@ loop1:
         Dim iPos As Integer
 
         Dim sWimAxleArray(4) As String
-        Dim iCurAxleNumber As Integer
-        Dim iCoutAppr As Integer
+        Dim iCurFieldIndex As Integer
+        Dim iFieldCount As Integer
 
 
         Try '---------------------------------------------------------------------
@@ -447,7 +441,7 @@ loop1:
             sLine = sLine.Replace(" ", ",")
             sLine = sLine.Replace(" ", ",")
             sLine = sLine.Replace(vbLf, "")
-            iCurAxleNumber = -1
+            iCurFieldIndex = -1
 
             While True
                 iPos = sLine.IndexOf(",,")
@@ -456,18 +450,18 @@ loop1:
             End While
 
             sWimAxleArray = sLine.Split(",")
-            iCoutAppr = UBound(sWimAxleArray) + 1
-            If iCoutAppr <= 3 Then DoStop() : Exit Sub 'CRASH
+            iFieldCount = UBound(sWimAxleArray) + 1
+            If iFieldCount <= 3 Then DoStop() : Exit Sub 'CRASH
             ' ReDim Preserve sets the upper bound to exactly index, so axles must arrive with
             ' rising indexes; a smaller index drops every entry above it.
             ReDim Preserve STRU_axleRT(index) 'the previous information is saved
 
             '---OrderNumder Order Number-----------------------------------
-            iCurAxleNumber += 1
-            If iCoutAppr > iCurAxleNumber Then
-                If IsNumeric2(sWimAxleArray(iCurAxleNumber)) Then
+            iCurFieldIndex += 1
+            If iFieldCount > iCurFieldIndex Then
+                If IsNumeric2(sWimAxleArray(iCurFieldIndex)) Then
                     ' An order number of 0 is rejected.
-                    If CInt(sWimAxleArray(iCurAxleNumber)) = 0 Then DoStop()
+                    If CInt(sWimAxleArray(iCurFieldIndex)) = 0 Then DoStop()
                     STRU_axleRT(index).OrderNumder = sWimAxleArray(0) 'OrderNumder 
                 Else
                     DoStop() 'Crash
@@ -479,9 +473,9 @@ loop1:
             End If '-------------------------------------------------------
 
             '---Weight--------------------------------------
-            iCurAxleNumber += 1
-            If iCoutAppr > iCurAxleNumber Then
-                If IsNumeric2(sWimAxleArray(iCurAxleNumber)) Then
+            iCurFieldIndex += 1
+            If iFieldCount > iCurFieldIndex Then
+                If IsNumeric2(sWimAxleArray(iCurFieldIndex)) Then
                     STRU_axleRT(index).Weight = sWimAxleArray(1)  'Weight
                 Else
                     DoStop() 'Crash
@@ -491,9 +485,9 @@ loop1:
             End If '---------------------------------------
 
             '---Speed_km_h--------------------------------------
-            iCurAxleNumber += 1
-            If iCoutAppr > iCurAxleNumber Then
-                If IsNumeric2(sWimAxleArray(iCurAxleNumber)) Then
+            iCurFieldIndex += 1
+            If iFieldCount > iCurFieldIndex Then
+                If IsNumeric2(sWimAxleArray(iCurFieldIndex)) Then
                     STRU_axleRT(index).Speed_km_h = sWimAxleArray(2) 'Speed_km_h 
                 Else
                     DoStop() 'Crash
@@ -503,9 +497,9 @@ loop1:
             End If '---------------------------------------
 
             '---Distance_mm--------------------------------------
-            iCurAxleNumber += 1
-            If iCoutAppr > iCurAxleNumber Then
-                If IsNumeric2(sWimAxleArray(iCurAxleNumber)) Then
+            iCurFieldIndex += 1
+            If iFieldCount > iCurFieldIndex Then
+                If IsNumeric2(sWimAxleArray(iCurFieldIndex)) Then
                     STRU_axleRT(index).Distance_mm = sWimAxleArray(3) 'Distance_mm 
                 Else
                     DoStop() 'Crash
@@ -543,11 +537,11 @@ loop1:
         Static fWagonWgt As Single
         If Index = 1 Then fWagonWgt = 0
 
-        Dim sWgnPrmtrs As String
+        Dim sUnitSuffix As String
 
         sFormat = "00000" + gsCurResolutionFormat
         sMeaseureT = sTrainT ' Default caption . it could be sLocT
-        sWgnPrmtrs = " " + LbLUnit.Text
+        sUnitSuffix = " " + LbLUnit.Text
         If RBTruck.Checked Then
             Exit Sub
         End If
@@ -567,7 +561,7 @@ loop1:
                 CurWagonCounter_flag = False
 
                 If Index = iHeadLastIndex Then 'locomotive ends here
-                    TotalWagonString = "Locomotive   Gross: " + Kill_L_0(fWagonWgt.ToString(sFormat)) + sWgnPrmtrs + vbCrLf
+                    TotalWagonString = "Locomotive   Gross: " + Kill_L_0(fWagonWgt.ToString(sFormat)) + sUnitSuffix + vbCrLf
                     TotalWagonString += "-----------------------------" + vbCrLf
                     fWagonWgt = 0
                 End If
@@ -585,20 +579,20 @@ loop1:
                     PrevTotalWagonString = TotalWagonString
                     ' Until a wagon completes, its partial sum is shown under the end-of-train
                     ' caption, so a report built mid-wagon treats it as the train's end.
-                    sLastWagonString = sMeaseureT + Kill_L_0(fLastWagonWgt.ToString(sFormat)) + sWgnPrmtrs
+                    sLastWagonString = sMeaseureT + Kill_L_0(fLastWagonWgt.ToString(sFormat)) + sUnitSuffix
 
                 Else ' The wagon is not ready
                     If Index <= iEndWagonIndex Then
                         fWagonWgt += STRU_axleRT(Index).Weight
                         fLastWagonWgt = fWagonWgt
-                        sLastWagonString = sMeaseureT + Kill_L_0(fLastWagonWgt.ToString(sFormat)) + sWgnPrmtrs
+                        sLastWagonString = sMeaseureT + Kill_L_0(fLastWagonWgt.ToString(sFormat)) + sUnitSuffix
                         If Index = iEndWagonIndex Then 'The Wagon is ready
                             sCurWagonString = ""
-                            sCurWagonString = sWagonT + iCurWagonCounter.ToString("000") + "  Gross: " + Kill_L_0(fWagonWgt.ToString(sFormat)) + sWgnPrmtrs
-                            sLastWagonString = sMeaseureT + Kill_L_0(fWagonWgt.ToString(sFormat)) + sWgnPrmtrs
+                            sCurWagonString = sWagonT + iCurWagonCounter.ToString("000") + "  Gross: " + Kill_L_0(fWagonWgt.ToString(sFormat)) + sUnitSuffix
+                            sLastWagonString = sMeaseureT + Kill_L_0(fWagonWgt.ToString(sFormat)) + sUnitSuffix
 
                             Me.mtrxWagonNumber.Text = "  Wagon # " + iCurWagonCounter.ToString("000")
-                            Me.mtrxWagonWgt.Text = "     Gross: " + vbCrLf + "  " + Kill_L_0(fWagonWgt.ToString(sFormat)) + sWgnPrmtrs
+                            Me.mtrxWagonWgt.Text = "     Gross: " + vbCrLf + "  " + Kill_L_0(fWagonWgt.ToString(sFormat)) + sUnitSuffix
 
                             GrParameters.Visible = False
                             mtrxWagonWgt.Visible = True
@@ -666,29 +660,29 @@ loop1:
     Private Function Kill_L_0(ByVal sStringNumber As String) As String
         '------------------------------------------------------
         Dim i As Integer
-        Dim N As Integer
+        Dim iLeftLength As Integer
         Dim sTempLeft As String
         Dim sTempRight As String
-        Dim sTma As String
+        Dim sChar As String
         Dim sSpaces As String
 
         sTempLeft = ""
         sTempRight = ""
-        sTma = "0"
+        sChar = "0"
 
-        N = sStringNumber.IndexOf(".") 'Find .
+        iLeftLength = sStringNumber.IndexOf(".") 'Find .
         sSpaces = ""
-        If N > 0 Then
-            sTempLeft = sStringNumber.Substring(0, N)
-            sTempRight = sStringNumber.Substring(N)
+        If iLeftLength > 0 Then
+            sTempLeft = sStringNumber.Substring(0, iLeftLength)
+            sTempRight = sStringNumber.Substring(iLeftLength)
         Else
             sTempLeft = sStringNumber
-            N = sTempLeft.Length
+            iLeftLength = sTempLeft.Length
         End If
 
-        For i = 0 To N - 1 'find position of the first nozero
-            sTma = sTempLeft.Substring(i, 1)
-            If sTma <> "0" Or i = N - 1 Then
+        For i = 0 To iLeftLength - 1 'find position of the first nozero
+            sChar = sTempLeft.Substring(i, 1)
+            If sChar <> "0" Or i = iLeftLength - 1 Then
                 sSpaces = New String(" "c, i)
                 Exit For
             End If
