@@ -12,40 +12,40 @@ Partial Public Class FrmELRELIO_WIM_AXLES
 
 
     Public Sub Read_ELRELIO_WIM(ByVal R_command As String, ByRef txtControl As Control, ByVal sResponseFormat As String, ByRef sResponse As String, ByVal defaultValue As String)
-        Dim I As Integer
+        Dim iRetries As Integer
         Dim J As Integer
-        Dim MSec As Integer
+        Dim iNumberLen As Integer
         Dim index As Integer
-        Dim tmpCom As String
+        Dim sNumber As String
         ' The command number sits between the leading letter and the first CR; e.g. "R1040\r"
         ' gives "1040".
-        Dim ichar As Integer = R_command.IndexOf(Chr(13))
-        If ichar >= 0 Then tmpCom = R_command.Substring(1, ichar - 1)
+        Dim ichar As Integer = R_command.IndexOf(ControlChars.Cr)
+        If ichar >= 0 Then sNumber = R_command.Substring(1, ichar - 1)
         ' Numbers above 10 use their own digit count as the echo length (e.g. "1040" gives 4);
         ' others use 1.
-        If CInt(tmpCom) > 10 Then
-            MSec = 2
-            MSec = tmpCom.Length
+        If CInt(sNumber) > 10 Then
+            iNumberLen = 2
+            iNumberLen = sNumber.Length
         Else
-            MSec = 1
+            iNumberLen = 1
         End If
 ReadAgain:
         sResponse = ""
         ' Expected reply length is 25 characters plus the echo length.
-        If Not Get_Response_From_ELRELIO(R_command, 25 + MSec, sResponse) Then
+        If Not Get_Response_From_ELRELIO(R_command, 25 + iNumberLen, sResponse) Then
             Exit Sub
         End If
         J = sResponse.Length
         ' The board must echo the command number first and end the value with a CR; any other
         ' reply, e.g. an empty or partial one after a timeout, is retried.
-        If sResponse.Length > MSec AndAlso sResponse.Substring(0, MSec) = tmpCom AndAlso sResponse.LastIndexOf(Chr(13)) > MSec Then
-            index = sResponse.LastIndexOf(Chr(13))
+        If sResponse.Length > iNumberLen AndAlso sResponse.Substring(0, iNumberLen) = sNumber AndAlso sResponse.LastIndexOf(ControlChars.Cr) > iNumberLen Then
+            index = sResponse.LastIndexOf(ControlChars.Cr)
             ' Reply layout is the echoed number, a CR, the value and a final CR; e.g.
-            ' "1040\r12.5\r" with MSec 4 gives Substring(5, 4) = "12.5".
-            Dim sss As String = sResponse.Substring(MSec + 1, index - 1 - MSec)
+            ' "1040\r12.5\r" with iNumberLen 4 gives Substring(5, 4) = "12.5".
+            Dim sValue As String = sResponse.Substring(iNumberLen + 1, index - 1 - iNumberLen)
 
-            sResponse = sResponse.Substring(MSec + 1)
-            sResponse = sss
+            sResponse = sResponse.Substring(iNumberLen + 1)
+            sResponse = sValue
             If sResponse.IndexOf(".") > 0 Then
                 ' The board always sends '.', but Convert.ToSingle parses with the current
                 ' culture, so the local decimal symbol is swapped in first.
@@ -68,8 +68,8 @@ ReadAgain:
                 MessageBox.Show("Card is buzy in Cow-mode", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
             End If
-            I += 1
-            If I >= 10 Then
+            iRetries += 1
+            If iRetries >= 10 Then
                 Select Case Exit_From_XXX_mode(sResponse, "Wim-mode")
                     Case 1
                         GoTo ReadAgain
@@ -160,8 +160,8 @@ ReadAgain:
     End Sub
 
     Private Sub SaveToBord_WIM_Parameters()
-        Dim i_p As Integer
-        Dim I_WIM_PARAM40 As Integer
+        Dim i_param As Integer
+        Dim iOld_param As Integer
         Dim sResponse As String
 
         Do_btnSaveToBord_Enabled(False)
@@ -173,7 +173,7 @@ ReadAgain:
         If IsNumeric2(txtDecimator.Text) Then
             iDecimator = CInt(txtDecimator.Text)
             If iDecimator <> Convert.ToInt32(lblDecimatorD_Text) Then
-                Write_ELRELIO_WIM("W25" & Chr(13) & iDecimator.ToString("0") & Chr(13), LBLWork, "0", sResponse)
+                Write_ELRELIO_WIM("W25" & ControlChars.Cr & iDecimator.ToString("0") & ControlChars.Cr, LBLWork, "0", sResponse)
                 ProgressBar1.Value = 30
                 Thread.Sleep(200)
             End If
@@ -184,31 +184,31 @@ ReadAgain:
         ProgressBar1.Value = 10
         ' i_WIM_PARAM40_D holds the value last read from the board; a write happens only when the
         ' computed value differs.
-        I_WIM_PARAM40 = i_WIM_PARAM40_D
-        i_p = Get_Param40()
-        If i_p <> I_WIM_PARAM40 Then
-            Write_ELRELIO_WIM("W1040" & Chr(13) & i_p.ToString("0") & Chr(13), LBLWork, "0", sResponse)
+        iOld_param = i_WIM_PARAM40_D
+        i_param = Get_Param40()
+        If i_param <> iOld_param Then
+            Write_ELRELIO_WIM("W1040" & ControlChars.Cr & i_param.ToString("0") & ControlChars.Cr, LBLWork, "0", sResponse)
             Thread.Sleep(200)
         End If
 
-        I_WIM_PARAM40 = txt_AutoZeroAct
+        iOld_param = txt_AutoZeroAct
 
         If Me.chkAutoZeroAct.CheckState = CheckState.Checked Then
-            i_p = 1
+            i_param = 1
         Else
-            i_p = 0
+            i_param = 0
         End If
-        If i_p <> I_WIM_PARAM40 Then
-            Write_ELRELIO_WIM("W1047" & Chr(13) & i_p.ToString("0") & Chr(13), LBLWork, "0", sResponse)
+        If i_param <> iOld_param Then
+            Write_ELRELIO_WIM("W1047" & ControlChars.Cr & i_param.ToString("0") & ControlChars.Cr, LBLWork, "0", sResponse)
             Thread.Sleep(200)
         End If
 
-        ' No control on this form sets cow-mode-starts-by-reset, so i_p takes that setting itself
+        ' No control on this form sets cow-mode-starts-by-reset, so i_param takes that setting itself
         ' (not the auto-zero checkbox state) and the board keeps its value.
-        i_p = f_CowModeStartsByReset
-        I_WIM_PARAM40 = f_CowModeStartsByReset
-        If i_p <> I_WIM_PARAM40 Then
-            Write_ELRELIO_WIM(cW_CowModeStartsByReset & i_p.ToString("0") & Chr(13), LBLWork, "0", sResponse)
+        i_param = f_CowModeStartsByReset
+        iOld_param = f_CowModeStartsByReset
+        If i_param <> iOld_param Then
+            Write_ELRELIO_WIM(cW_CowModeStartsByReset & i_param.ToString("0") & ControlChars.Cr, LBLWork, "0", sResponse)
             Thread.Sleep(200)
         End If
         ' With the RS485 address unchecked, the address is forced to 0 before saving.
@@ -221,21 +221,21 @@ ReadAgain:
         ' The address is read back after the write so the form shows what the board accepted.
         Read_RS_485_address()
 
-        I_WIM_PARAM40 = txt_With_PC
+        iOld_param = txt_With_PC
         If Me.ChkWithPC.CheckState = CheckState.Checked Then
-            i_p = 1
+            i_param = 1
         Else
-            i_p = 0
+            i_param = 0
         End If
-        If i_p <> I_WIM_PARAM40 Then
-            Write_ELRELIO_WIM("W1039" & Chr(13) & i_p.ToString("0") & Chr(13), LBLWork, "0", sResponse)
+        If i_param <> iOld_param Then
+            Write_ELRELIO_WIM("W1039" & ControlChars.Cr & i_param.ToString("0") & ControlChars.Cr, LBLWork, "0", sResponse)
             Thread.Sleep(200)
         End If
 
         ' Float parameters go out with four decimals, e.g. 1.5 as "1.5000".
-        If_fParam_is_New_Then_Save_to_Board(txtAutoZero_TimeLimit, i_AutoZero_TimeLimit, "W1050" & Chr(13))
-        If_fParam_is_New_Then_Save_to_Board(txtAutoZeroMin, f_AutoZeroMin, "W1048" & Chr(13))
-        If_fParam_is_New_Then_Save_to_Board(txtAutoZeroMax, f_AutoZeroMax, "W1049" & Chr(13))
+        If_fParam_is_New_Then_Save_to_Board(txtAutoZero_TimeLimit, i_AutoZero_TimeLimit, "W1050" & ControlChars.Cr)
+        If_fParam_is_New_Then_Save_to_Board(txtAutoZeroMin, f_AutoZeroMin, "W1048" & ControlChars.Cr)
+        If_fParam_is_New_Then_Save_to_Board(txtAutoZeroMax, f_AutoZeroMax, "W1049" & ControlChars.Cr)
 
         If ProgressBar1.Value = 0 Then
             lblErrMessage.Text = "???????"
@@ -266,7 +266,7 @@ ReadAgain:
         If IsNumeric2(txtFilter1.Text) Then
             iFilter1 = CInt(txtFilter1.Text)
             If iFilter1 <> Convert.ToInt32(LbLFilter1D_Text) Then
-                Write_ELRELIO_WIM("W23" & Chr(13) & iFilter1.ToString("0") & Chr(13), LBLWork, "0", sResponse)
+                Write_ELRELIO_WIM("W23" & ControlChars.Cr & iFilter1.ToString("0") & ControlChars.Cr, LBLWork, "0", sResponse)
                 Thread.Sleep(200)
             End If
         Else
@@ -275,7 +275,7 @@ ReadAgain:
         If IsNumeric2(txtFilter2.Text) Then
             iFilter2 = CInt(txtFilter2.Text)
             If iFilter2 <> Convert.ToInt32(LbLFilter2D_Text) Then
-                Write_ELRELIO_WIM("W24" & Chr(13) & iFilter2.ToString("0") & Chr(13), LBLWork, "0", sResponse)
+                Write_ELRELIO_WIM("W24" & ControlChars.Cr & iFilter2.ToString("0") & ControlChars.Cr, LBLWork, "0", sResponse)
                 ProgressBar1.Value = 20
                 Thread.Sleep(200)
             End If
@@ -285,7 +285,7 @@ ReadAgain:
         If IsNumeric2(txtDecimator.Text) Then
             iDecimator = CInt(txtDecimator.Text)
             If iDecimator <> Convert.ToInt32(lblDecimatorD_Text) Then
-                Write_ELRELIO_WIM("W25" & Chr(13) & iDecimator.ToString("0") & Chr(13), LBLWork, "0", sResponse)
+                Write_ELRELIO_WIM("W25" & ControlChars.Cr & iDecimator.ToString("0") & ControlChars.Cr, LBLWork, "0", sResponse)
                 ProgressBar1.Value = 30
                 Thread.Sleep(200)
             End If
@@ -315,16 +315,16 @@ ReadAgain:
     Public Sub Write_ELRELIO_WIM(ByVal W_command As String, ByVal txtControl As Control, ByVal sResponseFormat As String, ByRef sResponse As String)
         Dim I As Integer
         Dim J As Integer
-        Dim commandSupress As String
+        Dim sReply As String
         Dim sQuestCommand As String = ""
-        Dim iSupress As Integer = 0
+        Dim iRetries As Integer = 0
         Dim ichar As Integer
         Dim effectiveCom As String
         Dim lenCom As Integer
         Dim sNumber As String
         Dim iChByte As Integer
         Try
-            ichar = W_command.IndexOf(Chr(13))
+            ichar = W_command.IndexOf(ControlChars.Cr)
             If ichar >= 1 Then
                 ' A command has the form "W<num>\r<value>\r"; e.g. "W25\r8\r" gives number "25",
                 ' header "W25\r" and value "8\r".
@@ -338,12 +338,12 @@ ReadAgain:
                 ' The header goes out first, and the board answers with the number and a CR. A
                 ' reply without a CR is resent, up to 5 attempts.
                 If Get_Response_From_ELRELIO(sQuestCommand, iChByte, sResponse) Then
-                    ichar = sResponse.IndexOf(Chr(13))
+                    ichar = sResponse.IndexOf(ControlChars.Cr)
                     If ichar >= 1 Then
                         sResponse = sResponse.Substring(0, ichar)
                     Else
-                        iSupress = iSupress + 1
-                        If iSupress < 5 Then
+                        iRetries = iRetries + 1
+                        If iRetries < 5 Then
                             Continue While
                         End If
                     End If
@@ -364,20 +364,20 @@ ReadAgain:
             End If
 
 
-            sResponse = sQuestCommand & Chr(13) & sResponse
-            commandSupress = sResponse
+            sResponse = sQuestCommand & ControlChars.Cr & sResponse
+            sReply = sResponse
 
             J = sResponse.Length
             lenCom = sNumber.Length
-            J = commandSupress.IndexOf("OK") 'waits response = "notOK" if data changed and accepted
+            J = sReply.IndexOf("OK") 'waits response = "notOK" if data changed and accepted
             If J > 2 Then
                 ' The text between the number and the character before "OK" is shown; e.g.
                 ' "25\r8\rOK" gives Substring(3, 1) = "8".
-                commandSupress = commandSupress.Substring(lenCom + 1, J - lenCom - 2)
-                If IsNumeric2(commandSupress) Then
-                    txtControl.Text() = Convert.ToSingle(commandSupress).ToString(sResponseFormat)
+                sReply = sReply.Substring(lenCom + 1, J - lenCom - 2)
+                If IsNumeric2(sReply) Then
+                    txtControl.Text() = Convert.ToSingle(sReply).ToString(sResponseFormat)
                 Else
-                    txtControl.Text() = commandSupress
+                    txtControl.Text() = sReply
                 End If
             End If
             ' The progress bar moves 10 per write but never beyond its Maximum.
@@ -409,7 +409,7 @@ ReadAgain:
 
     Private Function WarningBeforeExit_old() As Boolean
         Dim myResult As DialogResult
-        myResult = MessageBox.Show(sAreUsureUwant2ExitFromLCW, "Attention!!!", MessageBoxButtons.YesNo, MessageBoxIcon.Warning, CType(ciFilter_Max, MessageBoxDefaultButton))
+        myResult = MessageBox.Show(sAreUsureUwant2ExitFromLCW, "Attention!!!", MessageBoxButtons.YesNo, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button2)
         Refresh()
         If myResult = DialogResult.Yes Then Return True Else Return False
     End Function
@@ -418,7 +418,6 @@ ReadAgain:
         Dim ufMax As String
         Dim ufMin As String
         Dim dblV As Double
-        Dim isngV As Double
         ' Whole-number limits are shown without decimals in the range message.
         If min = Int(min) Then
             ufMin = min.ToString("0")
@@ -434,9 +433,8 @@ ReadAgain:
         Try
             If IsNumeric2(txtBox.Text) Then
                 dblV = Convert.ToDouble(txtBox.Text)
-                isngV = Convert.ToDouble(dblV)
                 ' Both limits are inclusive.
-                If min <= isngV And isngV <= max Then
+                If min <= dblV And dblV <= max Then
                     txtBox.Forecolor = Color.Black
                     txtBox.Backcolor = Color.White
                     lblErrMessage.Text = ""
@@ -454,7 +452,7 @@ ReadAgain:
                     Do_txt_enabled(False)
                     ' Entries above 1,000,000 lose their last digit, e.g. 12345678 becomes
                     ' 1234567. An overflow in CLng ends in the Catch, which returns False.
-                    If isngV > 1000000 Then txtBox.Text = CStr(CLng(isngV) \ 10)
+                    If dblV > 1000000 Then txtBox.Text = CStr(CLng(dblV) \ 10)
                     Return False
                 End If
             Else
@@ -676,12 +674,12 @@ ReadAgain:
                 ' CInt rounds halves to even, e.g. 2.5 gives 2.
                 i_param = CInt(d_param)
                 If i_param <> iOld_param Then
-                    Write_ELRELIO_WIM(W_Command & i_param.ToString("0") & Chr(13), LBLWork, "0", sResponse)
+                    Write_ELRELIO_WIM(W_Command & i_param.ToString("0") & ControlChars.Cr, LBLWork, "0", sResponse)
                     Threading.Thread.Sleep(200)
                 Else
                     ' A yellow (flagged) box is written even when its value equals the old one.
                     If txtBox.Backcolor.Equals(Color.Yellow) Then
-                        Write_ELRELIO_WIM(W_Command & i_param.ToString("0") & Chr(13), LBLWork, "0", sResponse)
+                        Write_ELRELIO_WIM(W_Command & i_param.ToString("0") & ControlChars.Cr, LBLWork, "0", sResponse)
                         Threading.Thread.Sleep(200)
                     End If
                 End If
@@ -700,11 +698,11 @@ ReadAgain:
         Dim fOldValue As Single
         If IsNumeric2(txtBox.Text) Then
             f_param = Convert.ToSingle(txtBox.Text)
-            fOldValue = CSng(fOld_param)
+            fOldValue = fOld_param
             ' A yellow box gets a fake old value so it is always written.
             If txtBox.Backcolor.Equals(Color.Yellow) Then fOldValue = f_param - 1
             If f_param <> fOldValue Then
-                Write_ELRELIO_WIM(W_Command & f_param.ToString("0.0000") & Chr(13), LBLWork, "0", sResponse)
+                Write_ELRELIO_WIM(W_Command & f_param.ToString("0.0000") & ControlChars.Cr, LBLWork, "0", sResponse)
                 Thread.Sleep(200)
             End If
         Else
@@ -713,14 +711,12 @@ ReadAgain:
 
     Private Sub Txt_box_Changed(ByVal sender As System.Object, ByVal Min As Single, ByVal max As Single, ByVal OldValue As Single)
         Dim fcurValue As Single
-        Dim icurValue As Single
 
         ' Changes are ignored until the form is activated, so filling fields on load does not
         ' count as edits.
         If Not Activated_form_Flag Then Exit Sub
         If txt_Test(sender, Min, max) Then
-            icurValue = Convert.ToSingle(sender.text)
-            fcurValue = icurValue
+            fcurValue = Convert.ToSingle(sender.text)
             ' Each changed field adds one save step and 10 to ProgressBar_max; returning to the
             ' old value takes them back.
             If fcurValue <> OldValue Then
