@@ -14,7 +14,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
     Private Sub Load_LastTrainParametersFromFile()
         Dim file_no As Integer
 
-        Dim num As Single
+        Dim fFactor As Single
         Dim str_value As String
         Dim sFilePath As String = cLastTrainParameters_txt
         Dim line As String = ""
@@ -88,16 +88,16 @@ Partial Public Class FrmELRELIO_WIM_AXLES
                     ' A non-numeric factor becomes 1, meaning no correction, and shows as
                     ' "1.0000".
                     If IsNumeric2(str_value) = False Then str_value = CStr(1)
-                    num = Convert.ToSingle(str_value)
-                    fLTR_DirectionFactor = num
-                    Me.txt_LTR_CorrectionFactor.Text = num.ToString("0.0000")
+                    fFactor = Convert.ToSingle(str_value)
+                    fLTR_DirectionFactor = fFactor
+                    Me.txt_LTR_CorrectionFactor.Text = fFactor.ToString("0.0000")
 
                     line = LineInput(file_no) '  RTL Reverse Correction Factor
                     str_value = GetParam_StrValueFromString(line)
                     If IsNumeric2(str_value) = False Then str_value = CStr(1)
-                    num = Convert.ToSingle(str_value)
-                    fRTL_DirectionFactor = num
-                    Me.txt_RTL_CorrectionFactor.Text = num.ToString("0.0000")
+                    fFactor = Convert.ToSingle(str_value)
+                    fRTL_DirectionFactor = fFactor
+                    Me.txt_RTL_CorrectionFactor.Text = fFactor.ToString("0.0000")
 
                     ' Set Current correction factor
                     If RB_LeftToRight.Checked Then
@@ -253,9 +253,9 @@ Partial Public Class FrmELRELIO_WIM_AXLES
             PrintLine(file_no, LbLLastWagonNumberOfAxles.Text & ": " & cbxLastWagonNumberOfAxles.Text)
             PrintLine(file_no, LBLAutoStop.Text & ": " & txtAutoStop.Text)
             If ChkGetReportImmediately.Checked = False Then
-                iValue = CInt("0")
+                iValue = 0
             Else
-                iValue = CInt("1")
+                iValue = 1
             End If
             ' Written as 0 or 1 because the loader reads it back with CInt. Any other text would
             ' throw there.
@@ -285,13 +285,11 @@ Partial Public Class FrmELRELIO_WIM_AXLES
     Private Function GetParam_StrValueFromString(ByVal ParamString As String) As String
 
         Dim i_begin As Integer = -1
-        Dim substr As String
         ' Gets string value from a string line "what it is::: value" 
 
         i_begin = ParamString.IndexOf(":") + 1
         If i_begin > 0 Then
-            substr = ParamString.Substring(i_begin).Trim
-            Return substr
+            Return ParamString.Substring(i_begin).Trim
         Else
             Return cN_A
         End If
@@ -305,7 +303,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
 
         Dim i_begin As Integer = -1
         Dim substr As String
-        Dim num As Double
+        Dim dValue As Double
         ' Gets numeric value from a string line "what it is::: value" 
 
         i_begin = ParamString.IndexOf(":") + 1
@@ -313,8 +311,8 @@ Partial Public Class FrmELRELIO_WIM_AXLES
             substr = ParamString.Substring(i_begin).Trim
             If IsNumeric2(substr) Then
 
-                num = Convert.ToDouble(substr)
-                If num < 2 Or num > 1000 Then Return cN_A
+                dValue = Convert.ToDouble(substr)
+                If dValue < 2 Or dValue > 1000 Then Return cN_A
 
                 Return substr
             Else
@@ -392,7 +390,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
     ''' </summary>
     Private Function SelectFileNameForOpen(ByVal sPrefix As String, ByVal sTitle As String) As Boolean
         Dim LastWimResultsPath As String
-        Dim newFileName As String
+        Dim oldFileName As String
         Dim curr_FilePathDir As String
         Dim newFilterIndex As Integer
         Dim pos_slash As Integer
@@ -403,7 +401,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
 
         ' Set parameters for an Open dialog.
         newFilterIndex = 1
-        newFileName = AutoFileName
+        oldFileName = AutoFileName
         curr_FilePathDir = System.IO.Directory.GetCurrentDirectory()
         LastPath = curr_FilePathDir & cELRELIO_Readings
         LastWimResultsPath = LastPath
@@ -429,7 +427,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
             If openFileDialog1.ShowDialog() <> Windows.Forms.DialogResult.OK Then
 
                 LastPath = LastWimResultsPath.Replace(",", "")
-                AutoFileName = newFileName
+                AutoFileName = oldFileName
                 Return False
 
             End If
@@ -484,7 +482,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
     ''' </summary>
     Friend Function SelectFileNameForSave(ByVal sPrefix As String, ByVal sTitle As String, Optional ByVal DefaultFileName As String = "RRR.txt") As Boolean
         Dim LastWimResultsPath As String
-        Dim newFileName As String
+        Dim oldFileName As String
         Dim curr_FilePathDir As String
         Dim newFilterIndex As Integer
         Dim pos_slash As Integer
@@ -495,7 +493,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
 
         ' Set parameters for a Save dialog.
         newFilterIndex = 2
-        newFileName = AutoFileName
+        oldFileName = AutoFileName
         curr_FilePathDir = System.IO.Directory.GetCurrentDirectory()
         LastPath = curr_FilePathDir & cELRELIO_Readings
         LastWimResultsPath = LastPath
@@ -543,7 +541,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
             If saveFileDialog1.ShowDialog() <> Windows.Forms.DialogResult.OK Then
 
                 LastPath = LastWimResultsPath.Replace(",", "")
-                AutoFileName = newFileName
+                AutoFileName = oldFileName
                 Return False
 
             End If
