@@ -70,11 +70,11 @@ Partial Public Class FrmELRELIO_WIM_AXLES
                 System.Threading.Thread.Sleep(200)
                 m_CommPort.WriteCOM("x") 'exit
             Else
-                Dim sRes As DialogResult = MessageBox.Show("Board is busy in " + XXX_mode + "." + vbLf + vbCr + "Do you want to exit from " + XXX_mode + "?" + vbCrLf + _
+                Dim iAns As DialogResult = MessageBox.Show("Board is busy in " + XXX_mode + "." + vbLf + vbCr + "Do you want to exit from " + XXX_mode + "?" + vbCrLf + _
                                                            "--->   PLEASE MAKE SURE THAT INPUT #1 IS OFF!!!   <---" + vbCrLf + _
                                                            "If you click 'No' this application will terminate.", "Attention!!!", MessageBoxButtons.YesNo, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button2)
                 Refresh()
-                If sRes <> Windows.Forms.DialogResult.Yes Then
+                If iAns <> Windows.Forms.DialogResult.Yes Then
                     Return 0 'the program terminate
                 Else
                     Try
@@ -101,9 +101,9 @@ Partial Public Class FrmELRELIO_WIM_AXLES
                 lblErrMessage.Text = "Wait please!..."
                 lblErrMessage.Visible = True
             End If
-            Dim iC As Integer
+            Dim iPos As Integer
             Dim iWait_res As Integer = 0
-            Dim sFound As String = 0
+            Dim sReply As String = 0
             ' The loop stops early once the input contains "Exit from" or any "x". Read errors are
             ' ignored and polling continues until the budget is spent.
             For iT As Integer = 0 To iWaiteTime Step iSleep
@@ -111,11 +111,11 @@ Partial Public Class FrmELRELIO_WIM_AXLES
                     iWait_res = m_CommPort.Read(40)
                     System.Threading.Thread.Sleep(iSleep)
                     If iWait_res > 1 Then
-                        sFound = m_CommPort.InputStreamString
-                        iC = sFound.IndexOf("Exit from")
-                        If iC >= 0 Then Exit For
-                        iC = sFound.IndexOf("x")
-                        If iC >= 0 Then Exit For
+                        sReply = m_CommPort.InputStreamString
+                        iPos = sReply.IndexOf("Exit from")
+                        If iPos >= 0 Then Exit For
+                        iPos = sReply.IndexOf("x")
+                        If iPos >= 0 Then Exit For
                     End If
 
                 Catch ex As Exception
@@ -434,14 +434,14 @@ Partial Public Class FrmELRELIO_WIM_AXLES
 #Region " FILL "
     Private Sub Read_FILL_Parameters()
         Dim sRes As String
-        Dim sDecSymbol As String
+        Dim sFormat As String
         Read_ELRELIO_WIM("R7" + vbCr, LBLWork, "0", sRes, "25")
         ' R7 is read first and its reply is stored as the resolution factor.
         fResolution_factor = sRes
         Read_ELRELIO_WIM("R1081" + vbCr, LBLWork, "0", sRes, "1")
         If i_FiLL_by_Start = 2 Then
-            sDecSymbol = "0"
-        Else : sDecSymbol = gsCurResolutionFormat
+            sFormat = "0"
+        Else : sFormat = gsCurResolutionFormat
         End If
 
         Read_ELRELIO_WIM("R1084" + vbCr, LBLWork, "0", sRes, "1")
@@ -618,7 +618,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
         Try
 
             ' L_E = 0 requires Min strictly below Max, so equal limits are rejected.
-            If Not ValidationTest2(txtAutoZeroMax, txtAutoZeroMin, LbLAutoZeroMax, LbLAutoZeroMin, 0) Then Return False
+            If Not ValidationTest2(txtAutoZeroMax, txtAutoZeroMin, LbLAutoZeroMax, LbLAutoZeroMin, cLess) Then Return False
         Catch Exc As Exception
         End Try
         Restore_Forecolor_4_textbox()
@@ -655,7 +655,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
             fHiRange = Convert.ToSingle(txtHiContr.Text)
             If fHiRange <= fLoRange Then
                 If fHiRange = fLoRange Then
-                    If L_E = 1 Then
+                    If L_E = cLess_and_EQ Then
                         ' Do_txt_enabled(False) below locks every text box. Only the two offending
                         ' boxes are re-enabled, so the user must correct them first.
                         Do_txt_enabled(True) 'Any Txt.WINDOW!!!
