@@ -63,14 +63,14 @@ Partial Public Class FrmELRELIO_WIM_AXLES
         ' than 1 or 2 only closes it.
         FileClose(iFileNumP)
         Select Case iDo_SubP
-            Case 1
+            Case ciDo_Default_LastTrainParameters
                 Do_Default_LastTrainParameters()
-            Case 2
+            Case ciDo_cbxFile
                 Do_cbxFile(PathFileNameP)
         End Select
 
         ' Always returns 1.
-        Return 1
+        Return cAutoCorrectionFileDefault
     End Function
 
     ''' <summary>
@@ -117,7 +117,6 @@ Partial Public Class FrmELRELIO_WIM_AXLES
 
 
     Private Sub DoSaveAsWithFileNameCaption(ByVal sOriginFileName As String, ByVal sCopyFileName As String)
-        Dim sin As String = sOriginFileName
         Dim sData As String = ""
         Dim FileTo As Integer
         Dim FileFrom As Integer
@@ -125,7 +124,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
         ' first line.
         sCopyFileName = sCopyFileName.Replace(System.IO.Path.DirectorySeparatorChar & System.IO.Path.DirectorySeparatorChar, System.IO.Path.DirectorySeparatorChar)
         Try
-            If System.IO.File.Exists(sin) Then
+            If System.IO.File.Exists(sOriginFileName) Then
                 Try
                     FileTo = FreeFile()
                     FileOpen(FileTo, sCopyFileName, OpenMode.Output)
@@ -133,7 +132,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
                     AppendErrLogFile(Me.Name, "DoSaveAsWithFileNameCaption", "ex" & ex.Message, "    sCopyFileName= " & sCopyFileName)
                 End Try
                 FileFrom = FreeFile()
-                FileOpen(FileFrom, sin, OpenMode.Input)
+                FileOpen(FileFrom, sOriginFileName, OpenMode.Input)
                 ' The source's first line is read and dropped; the copy starts with its own file
                 ' name, then the remaining lines unchanged. An empty source makes LineInput throw,
                 ' and the outer handler closes both files.
@@ -160,19 +159,19 @@ Partial Public Class FrmELRELIO_WIM_AXLES
         ' Data lives beside the current directory: for C:\Apps\WIM the folders become
         ' C:\Apps\WIM-DATA\AXLES and C:\Apps\WIM-DATA\REPORTS.
         Dim k1 As Integer = sCrDir.LastIndexOf(System.IO.Path.DirectorySeparatorChar)
-        Dim sDrive As String
+        Dim sCrDirParent As String
         If k1 > 0 Then
-            sDrive = sCrDir.Substring(0, k1)
+            sCrDirParent = sCrDir.Substring(0, k1)
         Else
             AppendErrLogFile(Me.Name, "Do_DATA_Folders", "If k1 > 0 (else)", "    k1= " & k1 & " crDir =" & sCrDir)
         End If
-        Dim sParentDir As String = System.IO.Path.Combine(sDrive, "WIM-DATA")
+        Dim sParentDir As String = System.IO.Path.Combine(sCrDirParent, "WIM-DATA")
 
         sLastPathAXLES = System.IO.Path.Combine(sParentDir, "AXLES")
         sLastPathREPORTS = System.IO.Path.Combine(sParentDir, "REPORTS")
 
-        If Not System.IO.Directory.Exists(sDrive) Then
-            System.IO.Directory.CreateDirectory(sDrive)
+        If Not System.IO.Directory.Exists(sCrDirParent) Then
+            System.IO.Directory.CreateDirectory(sCrDirParent)
         End If
 
         ' CreateDirectory also creates the missing WIM-DATA parent.
@@ -267,9 +266,8 @@ Partial Public Class FrmELRELIO_WIM_AXLES
     ''' halves to the even integer.
     ''' </summary>
     Private Function Get_DirectionWeight_with_Resolution(ByVal fWeight As Single)
-        Dim b As Integer = CInt((fWeight / fResolution) / fResolution_factor)
-        Dim c As Integer = b
-        Get_DirectionWeight_with_Resolution = System.Convert.ToInt32(c * fResolution_factor) * fResolution
+        Dim iSteps As Integer = CInt((fWeight / fResolution) / fResolution_factor)
+        Get_DirectionWeight_with_Resolution = System.Convert.ToInt32(iSteps * fResolution_factor) * fResolution
     End Function
 
     Private Sub ChkGetResultsimmediately_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles ChkGetResultsimmediately.LostFocus
@@ -277,10 +275,10 @@ Partial Public Class FrmELRELIO_WIM_AXLES
     End Sub
 
     Private Sub Appl_SupportsOnly_My_Mode(ByVal XXX_mode As String)
-        Dim s As String = "This ELRELIO-WIM board supplies " & XXX_mode & " (not Wim-mode)." & vbCrLf _
+        Dim sMess As String = "This ELRELIO-WIM board supplies " & XXX_mode & " (not Wim-mode)." & vbCrLf _
                         & "This application supports only an ELRELIO-WIM board that supplies Wim-mode." & vbCrLf _
                         & "The applicatiion will terminate."
-        System.Windows.Forms.MessageBox.Show(s, "Attention!!!", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        System.Windows.Forms.MessageBox.Show(sMess, "Attention!!!", MessageBoxButtons.OK, MessageBoxIcon.Information)
         ' Ends the application once the message is closed.
         Do_End_application()
     End Sub
@@ -311,9 +309,9 @@ Partial Public Class FrmELRELIO_WIM_AXLES
         Dim iWgtLen As Integer
         Dim ke As Integer
         Dim cr_pos As Integer
-        Dim kSpace As Integer
+        Dim kExitFrom As Integer
         Dim sWgt As String = ""
-        Dim ssWgt As Single
+        Dim fWgt As Single
         Dim sCurrWTStr As String
 
         Try
@@ -346,12 +344,12 @@ LL:             ke = sWgt.IndexOf("e")
                             ' When the "e" lies past index 10, the reply is searched for an "Exit
                             ' from " banner, and everything up to 20 characters from its start is
                             ' dropped.
-                            kSpace = sWgt.IndexOf("Exit from ")
-                            If kSpace >= 0 Then
-                                AppendErrLogFile(Me.Name, "Get_Current_Weight()", "If k2 >= 0 ", "Var k2=" & kSpace & "   sWgt = " & sWgt)
-                                sWgt = sWgt.Substring(kSpace + 20)
+                            kExitFrom = sWgt.IndexOf("Exit from ")
+                            If kExitFrom >= 0 Then
+                                AppendErrLogFile(Me.Name, "Get_Current_Weight()", "If k2 >= 0 ", "Var k2=" & kExitFrom & "   sWgt = " & sWgt)
+                                sWgt = sWgt.Substring(kExitFrom + 20)
                             Else
-                                AppendErrLogFile(Me.Name, "Get_Current_Weight()", "If k2 < 0 ", "Var k2=" & kSpace & "   sWgt = " & sWgt)
+                                AppendErrLogFile(Me.Name, "Get_Current_Weight()", "If k2 < 0 ", "Var k2=" & kExitFrom & "   sWgt = " & sWgt)
                             End If
                         End If
                     Else
@@ -375,20 +373,20 @@ LL:             ke = sWgt.IndexOf("e")
 
                 If cr_pos > 0 Then
                     sWgt = sWgt.Substring(0, cr_pos)
-                    ssWgt = CSng(sWgt)
+                    fWgt = CSng(sWgt)
                     ' The software zero offset is subtracted before display, so with zero on the
                     ' display shows weight relative to the captured reading.
-                    ssWgt -= fZeroPC
-                    sWgt = ssWgt.ToString(gsCurResolutionFormat)
+                    fWgt -= fZeroPC
+                    sWgt = fWgt.ToString(gsCurResolutionFormat)
                     Dim bLen As Byte = sWgt.Length
-                    Dim s As String = ""
+                    Dim sPad As String = ""
                     ' Centres the value in an 8-character field: a 4-character value gets CInt(0.5
                     ' * 4) = 2 leading spaces, a 5-character one CInt(1.5) = 2, and 7 or more get
                     ' none.
                     If bLen < 7 Then
-                        s = New String(" "c, CInt(0.5 * (8 - bLen)))
+                        sPad = New String(" "c, CInt(0.5 * (8 - bLen)))
                     End If
-                    sWgt = s & sWgt
+                    sWgt = sPad & sWgt
                     DLED_CurWGT.Text = sWgt
                     mtrxTrainIsRunnig.Visible = False
                     ' One-shot: the first reading shown after Zero_On_Flag is set starts the
@@ -420,7 +418,7 @@ LL:             ke = sWgt.IndexOf("e")
         End Try
     End Sub
 
-    Private Sub Start_test(ByVal ssWgt As Single)
+    Private Sub Start_test(ByVal fWgt As Single)
         If Overflow_Flag Then
             btnStartEnd_Train.Enabled = False
             Show_Button_EnDisablbed(btnStartEnd_Train)
@@ -433,7 +431,7 @@ LL:             ke = sWgt.IndexOf("e")
             If btnStartEnd_Train.Text = cEnd_Train Then Exit Sub
             ' A reading above twice txtAutoZeroMax counts as load; with a limit of 5 the threshold
             ' is 10. Each counter resets the other, so only consecutive readings count.
-            If ssWgt > 2 * CSng(txtAutoZeroMax.Text) Then
+            If fWgt > 2 * CSng(txtAutoZeroMax.Text) Then
                 cSTGZ += 1
                 cSTLZ = 0
 
@@ -496,11 +494,11 @@ LL:             ke = sWgt.IndexOf("e")
     ''' READ REGISTERS FOR NEW WIM PARAMETERS
     ''' </summary>
     Private Sub Read_New_Wim_Parameters()
-        Dim sNote As String
-        Dim sMaxRValue As String = "0"
+        Dim sResponse As String
+        Dim sFormat As String = "0"
         'WIM REGISTER  0x0E  WIM_START_WEIGHT_AUTO_TIMEOUT_MS
 
-        Read_ELRELIO_WIM(cR_Start_WgtAuto_Timeout_ms, txtStartUpTimeout_ms, "0.00", sNote, 10)
+        Read_ELRELIO_WIM(cR_Start_WgtAuto_Timeout_ms, txtStartUpTimeout_ms, "0.00", sResponse, cD_Start_WgtAuto_Timeout_ms)
         ' Each field is parsed from the box Read_ELRELIO_WIM filled, so the box must hold a number or
         ' CSng throws.
         fStart_WgtAuto_Timeout_ms = CSng(txtStartUpTimeout_ms.Text)
@@ -509,24 +507,24 @@ LL:             ke = sWgt.IndexOf("e")
             Dim fWG As Single = System.Convert.ToSingle(txtStartUpTimeout_ms.Text)
         Catch ex As Exception
         End Try
-        sMaxRValue = "0.00"
+        sFormat = "0.00"
 
         ' The box is reformatted to two decimals after its value is cached.
-        txtStartUpTimeout_ms.Text = fStart_WgtAuto_Timeout_ms.ToString(sMaxRValue)
+        txtStartUpTimeout_ms.Text = fStart_WgtAuto_Timeout_ms.ToString(sFormat)
 
         'WIM REGISTER  0x14  WIM_START_INTERVAL_PERC
-        Read_ELRELIO_WIM(cR_StartInterval_perc, txtStartNoise, "0.0", sNote, 5)
+        Read_ELRELIO_WIM(cR_StartInterval_perc, txtStartNoise, "0.0", sResponse, cD_StartInterval_perc)
         fStartInterval_perc = CSng(txtStartNoise.Text)
         'WIM REGISTER  0x16  WIM_INTERVAL_PERC
-        Read_ELRELIO_WIM(cR_Interval_perc, txtMainReadings, "0.0", sNote, 30)
+        Read_ELRELIO_WIM(cR_Interval_perc, txtMainReadings, "0.0", sResponse, cD_Interval_perc)
         fInterval_perc = CSng(txtMainReadings.Text)
 
         'WIM REGISTER  0x5D  WIM_ACCUMULATED_DELTA
-        Read_ELRELIO_WIM(cR_AccumulatedDelta, TxtIntegration, "0", sNote, 1)
+        Read_ELRELIO_WIM(cR_AccumulatedDelta, TxtIntegration, "0", sResponse, cD_AccumulatedDelta)
         iAccumulatedDelta = CInt(TxtIntegration.Text)
 
         'WIM REGISTER  0x7C WIM_EXPECTED_SPEED
-        Read_ELRELIO_WIM(cR_ExpectedSpeed, txtExpectedSpeed, "0.00", sNote, 30)
+        Read_ELRELIO_WIM(cR_ExpectedSpeed, txtExpectedSpeed, "0.00", sResponse, cD_ExpectedSpeed)
         fExpectedSpeed = CSng(txtExpectedSpeed.Text)
     End Sub
 
