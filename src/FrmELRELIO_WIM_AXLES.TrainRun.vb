@@ -21,36 +21,36 @@ Partial Public Class FrmELRELIO_WIM_AXLES
     Private Function Get_Axle_String_old() As String 'odl ver works from 03-22-2005
         Dim ibytes As Integer
         Dim sAxleDataInput As String = ""
-        Dim ii As Integer
+        Dim iPos As Integer
 
         Dim ExMsg As String
-        Dim str As String
+        Dim sChunk As String
         While (True)
             Try
                 ibytes = m_CommPort.ReadCOM(MAX_LOCAL_MAX)
                 Threading.Thread.Sleep(10)
-                str = m_CommPort.InputStreamString
-                ii = str.IndexOf("Too fast")
+                sChunk = m_CommPort.InputStreamString
+                iPos = sChunk.IndexOf("Too fast")
 
-                If ii >= 0 Then
-                    AppendLogFile("Get_Axle_String()", str, " --- ")
-                    sAxleDataInput += str.Substring(ii + 1)
+                If iPos >= 0 Then
+                    AppendLogFile("Get_Axle_String()", sChunk, " --- ")
+                    sAxleDataInput += sChunk.Substring(iPos + 1)
                     Get_Axle_String_old = sAxleDataInput
                     Exit Function
                 End If
                 Try
                     ' Keeps only the ibytes characters actually read. If the buffer is shorter,
                     ' the chunk is dropped and logged.
-                    str = str.Substring(0, ibytes)
-                    sAxleDataInput += str
+                    sChunk = sChunk.Substring(0, ibytes)
+                    sAxleDataInput += sChunk
                 Catch ex As Exception
                     ExMsg = ex.Message
                     AppendLogFile("Get_Axle_String()", "exMsg", ExMsg)
                 End Try
 
                 ' A carriage return at index 0 does not end the read; more data is awaited.
-                ii = sAxleDataInput.IndexOf(vbCr)
-                If ii > 0 Then
+                iPos = sAxleDataInput.IndexOf(vbCr)
+                If iPos > 0 Then
                     Get_Axle_String_old = sAxleDataInput
                     Exit Function
                 End If
@@ -246,9 +246,9 @@ Partial Public Class FrmELRELIO_WIM_AXLES
         TotalString = ""
         Dim sStartTrain As String = ""
         Dim iK As Integer ' int32
-        Dim IsExit As Integer
-        Dim ExMsg As String
-        Dim WimSignature As String
+        Dim iWimModePos As Integer
+        Dim sSavedTitle As String
+        Dim sTimeoutMsg As String
         Dim iRetryCnt As Integer
         Dim questionString As String
         Dim result1 As System.Windows.Forms.DialogResult
@@ -301,11 +301,11 @@ Partial Public Class FrmELRELIO_WIM_AXLES
             Start_Train_Flag = True
             iK = -1
             sStartTrain = ""
-            WimSignature = "Read Error: Timeout error"
+            sTimeoutMsg = "Read Error: Timeout error"
             ' The title bar shows progress letters during the handshake (W for a wrong reply, E
             ' for a timeout, R for success), so the old title is kept here and restored once the
             ' handshake ends.
-            ExMsg = Me.Text
+            sSavedTitle = Me.Text
             Me.Text = ""
             iRetryCnt = 0
 ' Handshake into WIM mode: send "w", wait 150 ms, then send "V". The board's reply must contain
@@ -325,8 +325,8 @@ loop_get_WimSignature_1:
                 If iK >= 8 Then
                     Delay(100)
                     sStartTrain = m_CommPort.InputStreamString
-                    IsExit = sStartTrain.IndexOf("Wim-mode")
-                    If IsExit >= 0 Then
+                    iWimModePos = sStartTrain.IndexOf("Wim-mode")
+                    If iWimModePos >= 0 Then
                         mtrxTrainIsRunnig.ScrollText = False
                         mtrxTrainIsRunnig.Visible = Start_Train_Flag
                         mtrxTrainIsRunnig.Text = cWIM_waiting
@@ -349,7 +349,7 @@ loop_get_WimSignature_1:
             Catch exc As Exception
                 ' Only the exact timeout message text counts as "no reply yet"; any other
                 ' exception shows its message and ends the application.
-                If exc.Message = WimSignature Then
+                If exc.Message = sTimeoutMsg Then
                     Me.Text = Me.Text + "E"
                     ' Every timeout counts toward the limit, whichever way the handshake is retried.
                     System.Windows.Forms.Application.DoEvents()
@@ -386,7 +386,7 @@ loop_get_WimSignature_1:
                 End If
             End Try
 
-            Me.Text = ExMsg
+            Me.Text = sSavedTitle
             TxtGetText.Text = ""
             lblErrMessage.Text = ""
             btnStartEnd_Train.Text = cEnd_Train
@@ -424,7 +424,7 @@ loop_get_WimSignature_1:
         Dim sInputString As String
         Dim iExitFromWim As Integer
         Dim iErrCounter As Integer
-        Dim iMe_Text As String
+        Dim sStepTrace As String
 
         sTotalSum = ""
         sInputString = ""
@@ -434,7 +434,7 @@ loop_get_WimSignature_1:
         ' "x" asks the board to leave WIM mode. It answers with the total sum and then the exit
         ' message.
         m_CommPort.Write("x")
-        iMe_Text = iMe_Text + "1"
+        sStepTrace = sStepTrace + "1"
         ProgressBar1.Visible = True
         ProgressBar1.Value = 1
         ' The loop ends only when "Exit from WIM-mode" is found at an index above 0, or after the
@@ -451,7 +451,7 @@ loop_get_WimSignature_1:
                     ' makes Substring throw, which counts toward the error limit.
                     sTotalSum = sTotalSum.Substring(0, iK)
                     iTotalSumIndex = sTotalSum.IndexOf("Total sum")
-                    iMe_Text = iMe_Text + "2"
+                    sStepTrace = sStepTrace + "2"
                     If iTotalSumIndex >= 0 Then
                         iK = m_CommPort.ReadCOM(130)
                         Threading.Thread.Sleep(100)
@@ -459,7 +459,7 @@ loop_get_WimSignature_1:
                             sTotalSum = m_CommPort.InputStreamString
                             sTotalSum = sTotalSum.Substring(0, iK)
                             iExitFromWim = sTotalSum.IndexOf("Exit from WIM-mode")
-                            iMe_Text = iMe_Text + "3"
+                            sStepTrace = sStepTrace + "3"
                             If iExitFromWim > 0 Then
                                 AppendErrLogFile(Me.Name, "DoStopTrain", "if iExitFromWim > 0 ", " iK = " + iK.ToString + _
                                                                                                  "  sExitFromWim = " + sTotalSum + _
@@ -479,18 +479,18 @@ loop_get_WimSignature_1:
                         End If
                     Else
                         iExitFromWim = sTotalSum.IndexOf("Exit from WIM-mode")
-                        iMe_Text = iMe_Text + "4"
+                        sStepTrace = sStepTrace + "4"
                         If iExitFromWim > 0 Then
                             Exit While
                         End If
                     End If
                 Else
-                    iMe_Text = iMe_Text + "5"
+                    sStepTrace = sStepTrace + "5"
                     AppendLogFile("DoStopTrain", "if else {iK<=0}", "iK=" + iK.ToString)
                 End If
             Catch exc As Exception
                 iErrCounter = iErrCounter + 1
-                iMe_Text = iMe_Text + "6"
+                sStepTrace = sStepTrace + "6"
                 If iErrCounter > 10 Then
                     AppendErrLogFile(Me.Name, "DoStopTrain", "ex", "Ex.msg" + exc.Message)
                     Exit While
@@ -498,7 +498,7 @@ loop_get_WimSignature_1:
             End Try
             System.Windows.Forms.Application.DoEvents()
         End While
-        iMe_Text = iMe_Text + "7"
+        sStepTrace = sStepTrace + "7"
         btnStartEnd_Train.Text = cStart_Train
         Start_Train_Flag = False
         Real_Time_Flag = True
