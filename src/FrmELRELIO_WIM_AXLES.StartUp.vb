@@ -9,7 +9,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
         ' Activated fires each time the form regains focus. The flag, set once the decimal-symbol
         ' check passes, makes this start-up sequence run only once.
         If Activated_form_Flag Then Exit Sub
-        Dim iDecimalPoint As Integer
+        Dim iMarkerPos As Integer
         Dim sCardWIM_subVer As String
 
         Dim sFile As String = System.IO.Path.Combine("..", "UseSerialPortOnly.txt")
@@ -46,10 +46,10 @@ Partial Public Class FrmELRELIO_WIM_AXLES
         ' stops the application here.
         If DecSym <> "." Then
             MessageBox.Show("The decimal symbol in your System (Regional and Language Options/Customize) is not '.'" & _
-                             Chr(10) & Chr(13) & "This version supports only '.' decimal symbol." & _
-                             Chr(10) & Chr(13) & _
+                             ControlChars.Lf & ControlChars.Cr & "This version supports only '.' decimal symbol." & _
+                             ControlChars.Lf & ControlChars.Cr & _
                              "You may change the 'Decimal symbol' to '.' and the 'Digit grouping symbol' to ',' " & _
-                             Chr(10) & Chr(13) & "and then try to run this utility again.", "Attention!!!", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                             ControlChars.Lf & ControlChars.Cr & "and then try to run this utility again.", "Attention!!!", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End
         End If
         '----------------------------------------------------------------------------
@@ -71,11 +71,11 @@ Partial Public Class FrmELRELIO_WIM_AXLES
                 ' The marker file records an earlier "Yes" answer, so later starts go straight to
                 ' serial-port mode without asking again.
                 If Not File.Exists(sFile) Then
-                    Dim dr As DialogResult = MessageBox.Show("ELRELIO driver is not installed." & Chr(13) & Chr(10) & _
-                                     "In this case you can't use a USB port to communicate ELRELIO-WIM with PC." & Chr(13) & Chr(10) & _
-                                     "Options:" & Chr(13) & Chr(10) & _
-                                     "        Visit our site: http://www.vendor.example to read manual how to install ELRELIO driver." & Chr(13) & Chr(10) & _
-                                     "        Click 'Yes' if you want to use Serial Communicatons Port only." & Chr(13) & Chr(10) & _
+                    Dim dr As DialogResult = MessageBox.Show("ELRELIO driver is not installed." & ControlChars.CrLf & _
+                                     "In this case you can't use a USB port to communicate ELRELIO-WIM with PC." & ControlChars.CrLf & _
+                                     "Options:" & ControlChars.CrLf & _
+                                     "        Visit our site: http://www.vendor.example to read manual how to install ELRELIO driver." & ControlChars.CrLf & _
+                                     "        Click 'Yes' if you want to use Serial Communicatons Port only." & ControlChars.CrLf & _
                                      "        Click 'No' to terminate the application.", _
                                     "Attention!!!", MessageBoxButtons.YesNo, MessageBoxIcon.Information, MessageBoxDefaultButton.Button2)
                     If dr = Windows.Forms.DialogResult.No Then
@@ -121,7 +121,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
                     F_SEL_PRT.Save_LastPort_Config(m_ELRELIOPort)
                     Exit While
                 Else
-                    MessageBox.Show("This port is not connected to ELRELIO-WIM." & Chr(13) & "Select, please, another port ", _
+                    MessageBox.Show("This port is not connected to ELRELIO-WIM." & ControlChars.Cr & "Select, please, another port ", _
                                    "Error", MessageBoxButtons.OK)
                     ' A port that failed is marked as not ELRELIO-WIM so the list shows it that way,
                     ' and the loop asks for another port.
@@ -144,20 +144,20 @@ Partial Public Class FrmELRELIO_WIM_AXLES
 
         ' A carriage return after the first character of the version reply marks a board type this
         ' application cannot drive.
-        iDecimalPoint = sCard_version.IndexOf(Chr(13))
+        iMarkerPos = sCard_version.IndexOf(ControlChars.Cr)
 
-        If iDecimalPoint > 0 Then
-            MessageBox.Show("This application does not support this board." & Chr(13) & Chr(10) & _
+        If iMarkerPos > 0 Then
+            MessageBox.Show("This application does not support this board." & ControlChars.CrLf & _
                             "The application will terminate.", _
                              "Attention!!!", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End
         End If
 
         ' The reply is expected to start with "ELRELIO-WIM/V", which puts "-WIM/V" at index 4.
-        iDecimalPoint = sCard_version.IndexOf("-WIM/V")
+        iMarkerPos = sCard_version.IndexOf("-WIM/V")
         fAppVersion = Get_ApplVersionNum()
         AppendLogFile("Activated", sShortPortName, "---")
-        If iDecimalPoint >= 4 Then
+        If iMarkerPos >= 4 Then
             ' The text after the 13-character "ELRELIO-WIM/V" prefix is used, for example
             ' "ELRELIO-WIM/V3.1193" gives "3.1193", which becomes 3.1193.
             sCardWIM_subVer = sCard_version.Substring(13)
@@ -173,15 +173,14 @@ Partial Public Class FrmELRELIO_WIM_AXLES
                 End If
             End If
         Else
-            MessageBox.Show("This application does not support this board." & Chr(13) & Chr(10) & _
+            MessageBox.Show("This application does not support this board." & ControlChars.CrLf & _
                                "The application will terminate.", _
                                 "Attention!!!", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Do_End_application()
         End If
         ' The first 14 characters are the prefix plus the mode digit. Only V3 is set up here; a
         ' mode with no Case gets no action.
-        Dim smode As String = sCard_version.Substring(0, 14)
-        Select Case smode
+        Select Case sCard_version.Substring(0, 14)
             Case "ELRELIO-WIM/V1"
                 Appl_SupportsOnly_My_Mode("Fill-mode")
             Case "ELRELIO-WIM/V2"
@@ -212,8 +211,8 @@ Partial Public Class FrmELRELIO_WIM_AXLES
         Else
 
         End If
-        Dim p As String
-        Do_High_Speed_ELRELIO_WIM_Command("x", p)
+        Dim sReply As String
+        Do_High_Speed_ELRELIO_WIM_Command("x", sReply)
         SaveToBoardCounter = 0
 
         LbLWeight.Left = DLED_CurWGT.Left
@@ -274,24 +273,24 @@ Partial Public Class FrmELRELIO_WIM_AXLES
     Private Function GetELRELIO_Driver_Type() As String
         Try
 
-            Dim s As String, FTSER2K_SYS_File As String
+            Dim sWindowsDir As String, FTSER2K_SYS_File As String
             Dim FTD2XX_SYS_File As String
             Dim i As Integer
             Dim StatusNetwork As Int32
             ' The 255-character buffer receives the Windows directory followed by Chr(0). Only the
             ' text before the first null is the path.
             For i = 1 To 255
-                s = s + "0"
+                sWindowsDir = sWindowsDir + "0"
             Next
 
-            GetWindowsDirectory(s, s.Length)
-            i = s.IndexOf(Chr(0))
-            s = s.Substring(0, i)
+            GetWindowsDirectory(sWindowsDir, sWindowsDir.Length)
+            i = sWindowsDir.IndexOf(ControlChars.NullChar)
+            sWindowsDir = sWindowsDir.Substring(0, i)
 
-            Dim k As Integer = s.Length
+            Dim k As Integer = sWindowsDir.Length
 
-            FTSER2K_SYS_File = s & "\System32\Drivers\" & "FTSER2K.SYS"
-            FTD2XX_SYS_File = s & "\System32\Drivers\" & "FTD2XX.SYS"
+            FTSER2K_SYS_File = sWindowsDir & "\System32\Drivers\" & "FTSER2K.SYS"
+            FTD2XX_SYS_File = sWindowsDir & "\System32\Drivers\" & "FTD2XX.SYS"
 
             ' Only the virtual COM port driver file decides the result. On an exception the
             ' function shows "Stop 1" and returns Nothing, which the caller handles as its Case
@@ -363,15 +362,15 @@ STARTING_REPEAT:
                     ' 9 is the index where the version begins in the reply. For "ELRELIO-WIM/V3.11",
                     ' characters 9 to 13 give "V3.11" for the caption, and characters 10 to 13
                     ' give 3.11.
-                    Dim Firmware_version As Short = 9
+                    Dim iVersionStart As Short = 9
                     sCard_version = m_CommPort.InputStreamString
 
-                    Dim sCardWIM_subVer As String
-                    sCardWIM_subVer = sCard_version.Substring(0, 1)
-                    Select Case sCardWIM_subVer
+                    Dim sFirstChar As String
+                    sFirstChar = sCard_version.Substring(0, 1)
+                    Select Case sFirstChar
                         Case "V"
                         Case Else
-                            Select Case Test_1st_Char(sCardWIM_subVer)
+                            Select Case Test_1st_Char(sFirstChar)
                                 Case -10, 1
                                     ' Continue While sends "V" again on the open port. After 5
                                     ' tries the port is closed and the next baud rate is tried.
@@ -386,7 +385,7 @@ STARTING_REPEAT:
                                 Case 0
                                     End
                                 Case 9 ' letter V is found
-                                    Firmware_version = 9
+                                    iVersionStart = 9
                                 Case Else
                                     m_CommPort.Close()
                                     Return False
@@ -397,22 +396,22 @@ STARTING_REPEAT:
                     ' The caption is built only once. Any "(detected: ...)" text is moved back to
                     ' the end, after the version.
                     If Not Caption_defined_Flag Then
-                        Dim s1 As String, s3 As String, ii As Short
-                        s1 = Me.Text
-                        ii = s1.IndexOf("(detected:")
+                        Dim sCaption As String, sDetectedPart As String, iDetectedPos As Short
+                        sCaption = Me.Text
+                        iDetectedPos = sCaption.IndexOf("(detected:")
 
-                        If ii >= 0 Then
-                            s3 = " " & s1.Substring(ii)
-                            Me.Text = s1.Substring(0, ii) & cAppVersion & sCard_version.Substring(Firmware_version, 5) & s3
+                        If iDetectedPos >= 0 Then
+                            sDetectedPart = " " & sCaption.Substring(iDetectedPos)
+                            Me.Text = sCaption.Substring(0, iDetectedPos) & cAppVersion & sCard_version.Substring(iVersionStart, 5) & sDetectedPart
                         Else
-                            Me.Text = s1 & " " & cAppVersion & sCard_version.Substring(Firmware_version, 5)
+                            Me.Text = sCaption & " " & cAppVersion & sCard_version.Substring(iVersionStart, 5)
                         End If
 
                         Caption_defined_Flag = True
                     End If
 
-                    If IsNumeric2(sCard_version.Substring(Firmware_version + 1, 4)) Then
-                        fCard_version = sCard_version.Substring(Firmware_version + 1, 4)
+                    If IsNumeric2(sCard_version.Substring(iVersionStart + 1, 4)) Then
+                        fCard_version = sCard_version.Substring(iVersionStart + 1, 4)
                     Else
                         ' A version that is not numeric is recorded as 0.19.
                         fCard_version = 0.19
