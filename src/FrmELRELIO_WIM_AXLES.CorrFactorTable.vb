@@ -24,13 +24,13 @@ Partial Public Class FrmELRELIO_WIM_AXLES
         Dim LBLName As String
         Dim TxtName As String
         Dim SpaceLR As Integer
-        Sub New(LBL_p As String, LBLName_p As Control, TXT_p As String, TXTname_p As Control, Optional Max_X_Size As Integer = 400)
-            LBLName_p.Text = LBL_p
-            TXTname_p.Text = TXT_p
-            SpaceLR = Max_X_Size - TXTname_p.Width - LBLName_p.Width
-            TXTname_p.Top = LBLName_p.Top
-            TXTname_p.Left = LBLName_p.Left + LBLName_p.Width + SpaceLR
-            TXTname_p.Height = LBLName_p.Height
+        Sub New(LBLText_p As String, LBLControl_p As Control, TXTText_p As String, TXTControl_p As Control, Optional Max_X_Size As Integer = 400)
+            LBLControl_p.Text = LBLText_p
+            TXTControl_p.Text = TXTText_p
+            SpaceLR = Max_X_Size - TXTControl_p.Width - LBLControl_p.Width
+            TXTControl_p.Top = LBLControl_p.Top
+            TXTControl_p.Left = LBLControl_p.Left + LBLControl_p.Width + SpaceLR
+            TXTControl_p.Height = LBLControl_p.Height
         End Sub
     End Structure
 
@@ -42,9 +42,9 @@ Partial Public Class FrmELRELIO_WIM_AXLES
         Dim sAnswer As String
 
         'read iCalibZero,  fCalibGain 
-        Read_ELRELIO_WIM("R6" & Chr(13), LBLWork, "0", sAnswer, "-123")
+        Read_ELRELIO_WIM("R6" & vbCr, LBLWork, "0", sAnswer, "-123")
         iCalibZero = LBLWork.Text
-        Read_ELRELIO_WIM("R7" & Chr(13), LBLWork, "0.000000", sAnswer, "-0.01234")
+        Read_ELRELIO_WIM("R7" & vbCr, LBLWork, "0.000000", sAnswer, "-0.01234")
         If IsNumeric2(LBLWork.Text) Then
             Try
                 fCalibGain = Convert.ToSingle(LBLWork.Text)
@@ -73,7 +73,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
         'OrderNumber Example: “#1 2291 0 33 0 1 5 66 0 88 0 99 0 11 ,  0 \r\n”
         If iLastWagonType > iWagonType Then Exit Sub
         Dim uA As Single
-        Dim index, A, B, sVagonNur, sMaxIndex As Integer
+        Dim index, iPos, iCrPos, iField, iFieldCount As Integer
         Dim arValue(4) As String
         Dim sRaw As String
 
@@ -81,12 +81,12 @@ Partial Public Class FrmELRELIO_WIM_AXLES
             If TotalString = "" Then Exit Sub
 
             'STEP 1: FIND “#”
-            A = TotalString.IndexOf("#", iAxlePointer)
-            If A >= 0 Then
-                B = TotalString.IndexOf(vbCr, A)
-                If B >= 0 Then
-                    sRaw = TotalString.Substring(A + 1, B - A - 1) '[1 2291 0 33 0 1 5 66 0 88 0 99 0 11 , ]
-                    iAxlePointer = B
+            iPos = TotalString.IndexOf("#", iAxlePointer)
+            If iPos >= 0 Then
+                iCrPos = TotalString.IndexOf(vbCr, iPos)
+                If iCrPos >= 0 Then
+                    sRaw = TotalString.Substring(iPos + 1, iCrPos - iPos - 1) '[1 2291 0 33 0 1 5 66 0 88 0 99 0 11 , ]
+                    iAxlePointer = iCrPos
                 Else
                     'System Error
                     DoStop()
@@ -102,11 +102,11 @@ Partial Public Class FrmELRELIO_WIM_AXLES
 
             'STEP 3: Remove extra spaces or commas
             '[1 2291 0 33 0 1 5 66 0 88 0 99 0 11 , ]
-            sVagonNur = -1
+            iField = -1
 
             Do While True
-                A = sRaw.IndexOf(",,")
-                If A >= 0 Then
+                iPos = sRaw.IndexOf(",,")
+                If iPos >= 0 Then
                     sRaw = sRaw.Replace(",,", ",")
                 Else
                     Exit Do
@@ -114,18 +114,18 @@ Partial Public Class FrmELRELIO_WIM_AXLES
             Loop
             '[1,2291,0,33,0,1,5,66,0,88,0,99,0,11, 0\r\n]
             arValue = sRaw.Split(",")
-            sMaxIndex = arValue.Length
+            iFieldCount = arValue.Length
 
-            If sMaxIndex <= 3 Then DoStop()         'System Error
+            If iFieldCount <= 3 Then DoStop()         'System Error
             index = arValue(0) '999999
 
             ''Expand/resize Array, if necessary
             ReDim Preserve STRU_axleRT(index)
 
-            sVagonNur += 1
-            If sMaxIndex > sVagonNur Then 'STEP 16a
-                If IsNumeric2(arValue(sVagonNur)) Then 'STEP 6e
-                    If CInt(arValue(sVagonNur)) = 0 Then DoStop()
+            iField += 1
+            If iFieldCount > iField Then
+                If IsNumeric2(arValue(iField)) Then
+                    If CInt(arValue(iField)) = 0 Then DoStop()
                     STRU_axleRT(index).OrderNumder = arValue(0)
                 Else
                     DoStop()                    'System Error
@@ -133,10 +133,10 @@ Partial Public Class FrmELRELIO_WIM_AXLES
             Else
                 STRU_axleRT(index).OrderNumder = 11
             End If
-            sVagonNur += 1
-            If sMaxIndex > sVagonNur Then
-                If IsNumeric2(arValue(sVagonNur)) Then  'STEP 6e
-                    STRU_axleRT(index).Weight = arValue(1)     'STEP 19
+            iField += 1
+            If iFieldCount > iField Then
+                If IsNumeric2(arValue(iField)) Then
+                    STRU_axleRT(index).Weight = arValue(1)
                 Else
                     DoStop()                    'System Error
                 End If
@@ -144,20 +144,20 @@ Partial Public Class FrmELRELIO_WIM_AXLES
                 STRU_axleRT(index).Weight = 111
             End If
             'speed - km/h (1Byte, uint 0-255km/h)
-            sVagonNur += 1
-            If sMaxIndex > sVagonNur Then
-                If IsNumeric2(arValue(sVagonNur)) Then  'STEP 6e
-                    STRU_axleRT(index).Speed_km_h = arValue(2)     'STEP 19
+            iField += 1
+            If iFieldCount > iField Then
+                If IsNumeric2(arValue(iField)) Then
+                    STRU_axleRT(index).Speed_km_h = arValue(2)
                 Else
                     DoStop()                    'System Error
                 End If
             Else
                 STRU_axleRT(index).Speed_km_h = 222
             End If
-            sVagonNur += 1
-            If sMaxIndex > sVagonNur Then
-                If IsNumeric2(arValue(sVagonNur)) Then  'STEP 6e
-                    STRU_axleRT(index).Distance_mm = arValue(3)     'STEP 19
+            iField += 1
+            If iFieldCount > iField Then
+                If IsNumeric2(arValue(iField)) Then
+                    STRU_axleRT(index).Distance_mm = arValue(3)
                 Else
                     DoStop()                    'System Error
                 End If
@@ -189,35 +189,33 @@ Partial Public Class FrmELRELIO_WIM_AXLES
         ' This program is only executed if the correction file is missing or corrupt
         Dim CheckSum, File_Handle, FileHandle_Save As Integer
         Dim iCounter As Integer
-        Dim SAVECHKSUM_nur, strMsg, sLine As String
+        Dim sCheckSumFile, strMsg, sLine As String
         File_Handle = FreeFile()
 SaveCheckSum:
         Try
-            SAVECHKSUM_nur = "SaveCheckSum.txt"
+            sCheckSumFile = "SaveCheckSum.txt"
             FileHandle_Save = FreeFile()
-            FileOpen(FileHandle_Save, SAVECHKSUM_nur, OpenMode.Output)
+            FileOpen(FileHandle_Save, sCheckSumFile, OpenMode.Output)
             FileClose(FileHandle_Save)
 
             CheckSum = 0 : sTotalCheckSum = 0
             FileOpen(File_Handle, "CorrectionFactorTable.txt", OpenMode.Output)
-            'STEP 1
             PrintLine(File_Handle, "csCorrFactorTable_FileName()")      'the name of the configuration file (CorrectionFactorTable.txt)
             PrintLine(File_Handle, "Speed CorrFactor")                  'speed    correction factor
             PrintLine(File_Handle, "Flag_ChkActivate, False")
-            CheckSum = CheckSum + GetLocalCheckSum(SAVECHKSUM_nur, "csCorrFactorTable_FileName()")
-            CheckSum = CheckSum + GetLocalCheckSum(SAVECHKSUM_nur, "Speed CorrFactor")
-            CheckSum = CheckSum + GetLocalCheckSum(SAVECHKSUM_nur, "Flag_ChkActivate, False")
+            CheckSum = CheckSum + GetLocalCheckSum(sCheckSumFile, "csCorrFactorTable_FileName()")
+            CheckSum = CheckSum + GetLocalCheckSum(sCheckSumFile, "Speed CorrFactor")
+            CheckSum = CheckSum + GetLocalCheckSum(sCheckSumFile, "Flag_ChkActivate, False")
 
-            iCounter = 0 'STEP A
+            iCounter = 0
             For iCounter = 1 To 5
                 sLine = iCounter * 5 & " 1.000" 'Do the same precision for both tables
                 PrintLine(File_Handle, sLine)
-                CheckSum = CheckSum + GetLocalCheckSum(SAVECHKSUM_nur, sLine)
+                CheckSum = CheckSum + GetLocalCheckSum(sCheckSumFile, sLine)
             Next
 
-            'STEP 2
-            PrintLine(File_Handle, "End") : CheckSum = CheckSum + GetLocalCheckSum(SAVECHKSUM_nur, "End")
-            PrintLine(File_Handle, CheckSum) : '' STEP 3 
+            PrintLine(File_Handle, "End") : CheckSum = CheckSum + GetLocalCheckSum(sCheckSumFile, "End")
+            PrintLine(File_Handle, CheckSum)
             FileClose(File_Handle)
         Catch ex As Exception
             FileClose(File_Handle)  'it is also performed with an error!!!
@@ -226,7 +224,7 @@ SaveCheckSum:
                 If Cannot_access_the_file(ex.Message) Then GoTo SaveCheckSum                  '2nd perform of the copy of the line
                 Do_End_application()
             Else
-                'STEP 7 - There is A different reason for this error, e.g. access denied: ask as well
+                'There is A different reason for this error, e.g. access denied: ask as well
                 If Cannot_access_the_file(ex.Message) Then GoTo SaveCheckSum                  '2nd perform of the copy of the line
                 Do_End_application()
             End If
@@ -234,79 +232,76 @@ SaveCheckSum:
 
     End Sub
     Public Sub Load_CorrFactorTable_File()
-        'STEP 2
-        Dim Dum As String
+        Dim sLine As String
         Dim CheckSum, File_Handle, FileHandle_Save As Integer
         Dim iSpeedIndex As Integer
-        Dim SAVECHKSUM_nur As String
-        Dim A1() As String
-        Dim CheckSumCalculated As String
+        Dim sCheckSumFile As String
+        Dim arFields() As String
         Dim strTmp, strMsg As String
 CheckCorrespondingFiless:
         File_Handle = FreeFile()
         Try
-            If File.Exists("CorrectionFactorTable.txt") Then 'STEP 3
-                'STEP 4''Read the file SaveCheckSum.txt
-                SAVECHKSUM_nur = "SaveCheckSum.txt"
+            If File.Exists("CorrectionFactorTable.txt") Then
+                'Read the file SaveCheckSum.txt
+                sCheckSumFile = "SaveCheckSum.txt"
                 FileHandle_Save = FreeFile()
-                FileOpen(FileHandle_Save, SAVECHKSUM_nur, OpenMode.Output)
+                FileOpen(FileHandle_Save, sCheckSumFile, OpenMode.Output)
                 FileClose(FileHandle_Save)
 
                 ''------------------------------------------------------------------------
-                'STEP B - Open the file
+                'Open the file
                 CheckSum = 0 : sTotalCheckSum = 0
                 FileOpen(File_Handle, "CorrectionFactorTable.txt", OpenMode.Input)
 
                 'the name of the configuration file (CorrectionFactorTable.txt)
-                Dum = LineInput(File_Handle) : CheckSum = CheckSum + GetLocalCheckSum(SAVECHKSUM_nur, Dum)
+                sLine = LineInput(File_Handle) : CheckSum = CheckSum + GetLocalCheckSum(sCheckSumFile, sLine)
                 'speed    correction factor
-                Dum = LineInput(File_Handle) : CheckSum = CheckSum + GetLocalCheckSum(SAVECHKSUM_nur, Dum)
-                Dum = LineInput(File_Handle) : CheckSum = CheckSum + GetLocalCheckSum(SAVECHKSUM_nur, Dum)
+                sLine = LineInput(File_Handle) : CheckSum = CheckSum + GetLocalCheckSum(sCheckSumFile, sLine)
+                sLine = LineInput(File_Handle) : CheckSum = CheckSum + GetLocalCheckSum(sCheckSumFile, sLine)
 
-                Flag_ChkActivate = (Dum.IndexOf("True") >= 0)
+                Flag_ChkActivate = (sLine.IndexOf("True") >= 0)
 
                 'read 5 lines
-                iSpeedIndex = 0 'STEP A
-                ReDim Preserve CFT_fSpeed_CorFacTab(5)                  'STEP B1
+                iSpeedIndex = 0
+                ReDim Preserve CFT_fSpeed_CorFacTab(5)
                 ReDim Preserve CFT_fCorrFact_CorFacTab(5)
                 For iSpeedIndex = 1 To 5
-                    Dum = LineInput(File_Handle) : CheckSum = CheckSum + GetLocalCheckSum(SAVECHKSUM_nur, Dum)
-                    A1 = DoOnly1spaceAsSeporator(Dum)                                   'STEP c1 
-                    CFT_fSpeed_CorFacTab(iSpeedIndex) = A1(0)               'STEP C2
-                    CFT_fCorrFact_CorFacTab(iSpeedIndex) = A1(1)                'STEP C2
+                    sLine = LineInput(File_Handle) : CheckSum = CheckSum + GetLocalCheckSum(sCheckSumFile, sLine)
+                    arFields = DoOnly1spaceAsSeporator(sLine)
+                    CFT_fSpeed_CorFacTab(iSpeedIndex) = arFields(0)
+                    CFT_fCorrFact_CorFacTab(iSpeedIndex) = arFields(1)
                 Next
                 'read a line
                 ' Read the next line
-                Dum = LineInput(File_Handle) : CheckSum = CheckSum + GetLocalCheckSum(SAVECHKSUM_nur, Dum)
+                sLine = LineInput(File_Handle) : CheckSum = CheckSum + GetLocalCheckSum(sCheckSumFile, sLine)
 
-                Dum = LineInput(File_Handle) 'STEP 5  
+                sLine = LineInput(File_Handle)
                 'check if the file is corrupted
                 FileClose(File_Handle)
-                CheckSumCalculated = Dum.Trim
-                If CheckSum <> CInt(CheckSumCalculated) Then
+                If CheckSum <> CInt(sLine.Trim) Then
                     strTmp = "Correction Factors table is corrupt. " & vbCrLf & _
                               "All correction factors are set to the default (1.000)." & vbCrLf & _
                               "Click 'OK’ to continue." & vbCrLf
                     MessageBox.Show(strTmp, "Attention!!!", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                    Do_Defaullt_CorrFactorTable_File() 'STEP 6
+                    Do_Defaullt_CorrFactorTable_File()
                     GoTo CheckCorrespondingFiless
                 End If
             Else
-                Do_Defaullt_CorrFactorTable_File() 'STEP 6
+                Do_Defaullt_CorrFactorTable_File()
                 GoTo CheckCorrespondingFiless
             End If ''------------------------------------------------------------------------
 
-        Catch ex As Exception 'STEP 7
+        Catch ex As Exception
             FileClose(File_Handle)  'it is also performed with an error!!!
             strMsg = "The process cannot access the file"
             If ex.Message.IndexOf(strMsg) >= 0 Then         'if yes, there is really A problem!
                 If Cannot_access_the_file(ex.Message) Then
-                    Do_Defaullt_CorrFactorTable_File() 'STEP 6
+                    Do_Defaullt_CorrFactorTable_File()
                     GoTo CheckCorrespondingFiless                  '2nd perform of the copy of the line
                 End If
                 Do_End_application()
-            Else 'STEP 7 - There is A different reason for this error 'and now try it again! 
-                Do_Defaullt_CorrFactorTable_File() 'STEP 6
+            Else 'There is A different reason for this error 'and now try it again! 
+                Do_Defaullt_CorrFactorTable_File()
                 GoTo CheckCorrespondingFiless                  '2nd perform of the copy of the line
             End If
         End Try
@@ -338,19 +333,19 @@ CheckCorrespondingFiless:
         Dim minDist As Single = 11111
         Dim iClosestIndex As Integer
         Dim fCF As Single
-        Dim iSpeedIndex, isWgt_Speed_Distance As Integer
+        Dim iSpeedIndex, iSpacePos As Integer
         Dim str_Speed_Vag As String : Dim fSpeed As Single
         Dim A() As String
 
         fCF = 1 : 'Default value
 
         If Flag_ChkActivate Then
-            isWgt_Speed_Distance = sWgt_Speed_Distance.IndexOf(" ")
-            If isWgt_Speed_Distance > 0 Then
-                str_Speed_Vag = sWgt_Speed_Distance.Substring(isWgt_Speed_Distance).Trim
-                isWgt_Speed_Distance = str_Speed_Vag.IndexOf(" ")
-                If isWgt_Speed_Distance > 0 Then
-                    str_Speed_Vag = str_Speed_Vag.Substring(0, isWgt_Speed_Distance)
+            iSpacePos = sWgt_Speed_Distance.IndexOf(" ")
+            If iSpacePos > 0 Then
+                str_Speed_Vag = sWgt_Speed_Distance.Substring(iSpacePos).Trim
+                iSpacePos = str_Speed_Vag.IndexOf(" ")
+                If iSpacePos > 0 Then
+                    str_Speed_Vag = str_Speed_Vag.Substring(0, iSpacePos)
                     ''----------------------------------------------------------------------
                     If IsNumeric2(str_Speed_Vag) Then
                         fSpeed = str_Speed_Vag
@@ -394,14 +389,14 @@ CheckCorrespondingFiless:
             Return False
         End If
     End Function
-    Public Sub Show_Button_EnDisablbed(bButton As Control)
+    Public Sub Show_Button_EnDisablbed(oButton As Control)
 
-        If bButton.Enabled Then
-            bButton.ForeColor = SystemColors.HighlightText
+        If oButton.Enabled Then
+            oButton.ForeColor = SystemColors.HighlightText
         Else
-            bButton.ForeColor = SystemColors.ControlDark
+            oButton.ForeColor = SystemColors.ControlDark
         End If
-        bButton.Refresh()
+        oButton.Refresh()
 
     End Sub
 End Class
