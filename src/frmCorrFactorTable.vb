@@ -49,7 +49,7 @@ Public Class frmCorrFactorTable
             iTxt2Height = 26
 
             coll = New Collection
-            ' Index 0 is unused; rows are 1 to ciMax, and the loops below hard-code 5, so they
+            ' Index 0 is unused; rows are 1 to ciMax, and the pair loop below hard-codes 4, so it
             ' must change with ciMax.
             ReDim Preserve txt_ArrSpeed(ciMax)
             ReDim Preserve txt_ArrCorrFactor(ciMax)
@@ -124,7 +124,7 @@ Public Class frmCorrFactorTable
     End Sub
     Public Sub Do_CorrFactorTable_File()
         Dim i As Integer, FileNo As Integer
-        Dim s As String
+        Dim sCheckSumFile As String
         ' Do_Validation_test returns 1 when the speeds do not ascend, and then nothing is written
         ' or stored.
         If Do_Validation_test() > 0 Then Exit Sub
@@ -134,9 +134,9 @@ Public Class frmCorrFactorTable
 
         ' Output mode empties SaveCheckSum.txt before the checksum pass, and its name is passed to
         ' every GetLocalCheckSum call.
-        s = "SaveCheckSum.txt"
+        sCheckSumFile = "SaveCheckSum.txt"
         FileNo = FreeFile()
-        FileOpen(FileNo, s, OpenMode.Output)
+        FileOpen(FileNo, sCheckSumFile, OpenMode.Output)
         FileClose(FileNo)
 
         Dim lCheckSum As Integer
@@ -154,28 +154,28 @@ Public Class frmCorrFactorTable
         ' Each checksum call repeats the exact text of the PrintLine above it, so the checksum
         ' covers exactly the printed lines; if a printed text changes, its GetLocalCheckSum
         ' argument must change with it.
-        lCheckSum = lCheckSum + GetLocalCheckSum(s, "csCorrFactorTable_FileName()")
-        lCheckSum = lCheckSum + GetLocalCheckSum(s, "Speed CorrFactor")
-        lCheckSum = lCheckSum + GetLocalCheckSum(s, "Flag_ChkActivate, " & ChkActivate.Checked)
+        lCheckSum = lCheckSum + GetLocalCheckSum(sCheckSumFile, "csCorrFactorTable_FileName()")
+        lCheckSum = lCheckSum + GetLocalCheckSum(sCheckSumFile, "Speed CorrFactor")
+        lCheckSum = lCheckSum + GetLocalCheckSum(sCheckSumFile, "Flag_ChkActivate, " & ChkActivate.Checked)
 
-        For i = 1 To 5
+        For i = 1 To ciMax
             CFT_fSpeed_CorFacTab(i) = CSng(txt_ArrSpeed(i).Text)
             CFT_fCorrFact_CorFacTab(i) = CSng(txt_ArrCorrFactor(i).Text)
         Next i
         ' The stored flag is updated here so later change checks compare against the saved state.
         Flag_ChkActivate = ChkActivate.Checked
-        For i = 1 To 5
+        For i = 1 To ciMax
             PrintLine(FileNo, txt_ArrSpeed(i).Text & "  " & txt_ArrCorrFactor(i).Text)
-            lCheckSum = lCheckSum + GetLocalCheckSum(s, txt_ArrSpeed(i).Text & "  " & txt_ArrCorrFactor(i).Text)
+            lCheckSum = lCheckSum + GetLocalCheckSum(sCheckSumFile, txt_ArrSpeed(i).Text & "  " & txt_ArrCorrFactor(i).Text)
 
         Next i
         PrintLine(FileNo, "End")
-        lCheckSum = lCheckSum + GetLocalCheckSum(s, "End")
+        lCheckSum = lCheckSum + GetLocalCheckSum(sCheckSumFile, "End")
         ' The checksum is written as the last line, after "End".
         PrintLine(FileNo, lCheckSum)
         FileClose(FileNo)
         LbLErrMessage.Refresh()
-        For i = 1 To 5
+        For i = 1 To ciMax
             txt_ArrSpeed(i).BackColor = Color.White
             txt_ArrSpeed(i).ForeColor = Color.Black
             txt_ArrCorrFactor(i).BackColor = Color.White
@@ -192,7 +192,7 @@ Public Class frmCorrFactorTable
     Public Sub Fill_CorrFactorTable_File()
         Dim i As Integer
 
-        For i = 1 To 5
+        For i = 1 To ciMax
             txt_ArrSpeed(i).Text = CFT_fSpeed_CorFacTab(i)
             txt_ArrCorrFactor(i).Text = CFT_fCorrFact_CorFacTab(i)
 
@@ -230,7 +230,7 @@ Public Class frmCorrFactorTable
     Public Sub Do_Table_Enabled(ByVal FT As Boolean)
         Dim i As Integer
 
-        For i = 1 To 5
+        For i = 1 To ciMax
             txt_ArrSpeed(i).Enabled = FT
             txt_ArrCorrFactor(i).Enabled = FT
         Next i
@@ -239,7 +239,7 @@ Public Class frmCorrFactorTable
     Public Sub Do_Table_Enabled_with(ByVal FT As Boolean)
         Dim i As Integer
 
-        For i = 1 To 5
+        For i = 1 To ciMax
             txt_ArrSpeed(i).Enabled = FT
             txt_ArrCorrFactor(i).Enabled = FT
             If Not (FT) Then
@@ -361,10 +361,10 @@ Public Class frmCorrFactorTable
 
     Public Function Do_Validation_test() As Integer
         Dim i As Integer, fOldVal As Single, fVal As Single
-        Dim b As Integer
-        b = 0
+        Dim iFailed As Integer
+        iFailed = 0
         LbLErrMessage.Text = ""
-        For i = 1 To 5
+        For i = 1 To ciMax
             ' An edited box keeps its highlight, so Are_data_changed still counts it after a
             ' failed check.
             If Not txt_ArrSpeed(i).BackColor.Equals(ChangeDataColor) Then txt_ArrSpeed(i).BackColor = Color.White
@@ -384,12 +384,12 @@ Public Class frmCorrFactorTable
                 txt_ArrSpeed(i + 1).BackColor = Color.Yellow
                 txt_ArrSpeed(i).ForeColor = Color.Red
                 txt_ArrSpeed(i + 1).ForeColor = Color.Red
-                b = 1
+                iFailed = 1
                 Exit For
             End If
         Next i
         Timer1.Enabled = LbLErrMessage.Text <> ""
-        Do_Validation_test = b
+        Do_Validation_test = iFailed
 
     End Function
 
