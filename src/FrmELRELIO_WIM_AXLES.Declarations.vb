@@ -120,12 +120,12 @@ Partial Public Class FrmELRELIO_WIM_AXLES
     Dim fCurrDirectionFactor As Single = 1.0
     Dim fLTR_DirectionFactor As Single = 1.0
     Dim fRTL_DirectionFactor As Single = 1.0
-    Dim fDirectionFactor_Min As Single = cMin_Start_WgtAuto_Timeout_ms
+    Dim fDirectionFactor_Min As Single = 0.01
     Dim fDirectionFactor_Max As Single = 100
     Dim ShowDirection_Flag As Boolean = False
 
     Dim fResolution_factor As Single = 0.012345
-    Dim fResolution As Single = cMin_Start_WgtAuto_Timeout_ms
+    Dim fResolution As Single = 0.01
 
     Dim sWarning As String = "Attention!!!: Perhaps, you forgot to click 'Start'"
 
@@ -150,7 +150,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
     Dim AccumulatedDelta As Integer = 222
     Dim AccumulatedDelta2 As Integer = 222
     Dim cMin_AccumulatedDelta As Integer = 0
-    Dim cMax_AccumulatedDelta As Integer = ciDecimatorMax
+    Dim cMax_AccumulatedDelta As Integer = 1000
 
     Dim f_ExpectedSpeed As Single = 1
     Dim fAppVersion As Single = 1.0
@@ -172,8 +172,8 @@ Partial Public Class FrmELRELIO_WIM_AXLES
     ''' Filters and decimator share a lower limit of 2. Their upper limits come from the shared
     ''' constants ciFilter_Max and ciDecimatorMax.
     ''' </summary>
-    Dim iFilter1Min As Integer = 2
-    Dim iFilter2Min As Integer = 2
+    Dim iFilter1Min As Integer = ciFilter_Min
+    Dim iFilter2Min As Integer = ciFilter_Min
     Dim iDecimatorMin As Integer = 2
 
     Dim iFilter1Max As Integer = ciFilter_Max
@@ -188,16 +188,16 @@ Partial Public Class FrmELRELIO_WIM_AXLES
     ''' Card and PC mode codes share the same values (0, 1, 3, 4). Code 2 is not assigned in either
     ''' set.
     ''' </summary>
-    Dim iStart_by_PC_only_Card As Integer = 0
+    Dim iStart_by_PC_only_Card As Integer = Start_by_PC_only
 
-    Dim iStartEnd_by_Input1_on_off_Card As Integer = 1
-    Dim iStartByInp1on_EndByInp2onCard As Integer = 3
-    Dim iSendResultImmediatelly_Card As Integer = 4
+    Dim iStartEnd_by_Input1_on_off_Card As Integer = StartEnd_by_Input1_on_off
+    Dim iStartByInp1on_EndByInp2onCard As Integer = Start_by_Input1_on__End_By_input2_on
+    Dim iSendResultImmediatelly_Card As Integer = SendResultImmediatelly
 
-    Dim iStart_by_PC_only_PC As Integer = 0
-    Dim iStartEnd_by_Input1_on_off_PC As Integer = 1
-    Dim iStartByInp1on_EndByInp2on_PC As Integer = 3
-    Dim iSendResultImmediatelly_PC As Integer = 4
+    Dim iStart_by_PC_only_PC As Integer = Start_by_PC_only
+    Dim iStartEnd_by_Input1_on_off_PC As Integer = StartEnd_by_Input1_on_off
+    Dim iStartByInp1on_EndByInp2on_PC As Integer = Start_by_Input1_on__End_By_input2_on
+    Dim iSendResultImmediatelly_PC As Integer = SendResultImmediatelly
 
 #End Region
 #End Region
@@ -216,9 +216,9 @@ Partial Public Class FrmELRELIO_WIM_AXLES
     Dim RealMaxNumberOfPorts As Integer = 255
 
     ''' <summary>
-    ''' Holds exactly ciFilter_Max entries, indexed 0 to ciFilter_Max - 1.
+    ''' Holds exactly 256 entries, indexed 0 to 255.
     ''' </summary>
-    Dim Serial_Number(ciFilter_Max - 1) As String
+    Dim Serial_Number(255) As String
     Dim PortType As String = "COM"
     Dim CommunicationStatus As Boolean = False
     Dim NotNumberCounter As Integer = 0
@@ -304,8 +304,8 @@ Partial Public Class FrmELRELIO_WIM_AXLES
 
     Dim f_Threshold_Min As Single = 0
     Dim f_Threshold_Max As Single = 50000
-    Dim f_ScaleWidth_Min As Single = cMin_Start_WgtAuto_Timeout_ms
-    Dim f_ScaleWidth_Max As Single = cMax_Start_WgtAuto_Timeout_ms
+    Dim f_ScaleWidth_Min As Single = 0.01
+    Dim f_ScaleWidth_Max As Single = 1000
     Dim i_Wim_Timeout_Min As Integer = 0
     Dim i_Wim_Timeout_Max As Integer = 1000000
 
@@ -323,9 +323,9 @@ Partial Public Class FrmELRELIO_WIM_AXLES
 
 
     Dim i_AutoZero_TimeLimit_Min As Integer = 2
-    Dim i_Autozero_TimeLimit_Max As Integer = ciDecimatorMax
+    Dim i_Autozero_TimeLimit_Max As Integer = 1000
     Dim f_AutoZeroMin_Min As Single = -1000
-    Dim f_AutoZeroMin_Max As Single = cMax_Start_WgtAuto_Timeout_ms
+    Dim f_AutoZeroMin_Max As Single = 1000
     ''' <summary>
     ''' Copies the value of f_AutoZeroMin_Min once, at construction, giving -1000. Fields initialize
     ''' in declaration order, so this must stay below the line it copies, and later changes to the

@@ -255,9 +255,9 @@ Partial Public Class FrmELRELIO_WIM_AXLES
         Dim Location As Int32, SerNum As String, Description As String
         Dim ii As Integer, ftStatus As Int32, ftHandle As Int32
 
-        ' SerNum is filled to ciFilter_Max (256) characters, so the string has a fixed length
+        ' SerNum is filled to 256 characters, so the string has a fixed length
         ' before the device query fills it. Description reuses the same length.
-        For ii = 1 To ciFilter_Max
+        For ii = 1 To 256
             SerNum = SerNum & "_"
         Next
         Description = SerNum
