@@ -189,44 +189,42 @@ Public Class FrmPrintReport
     Private Sub btnSaveToFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSaveToFile.Click
         Dim ReportContent As String = Me.txtResults.Text
         Dim SaveFullFileName, LastDL02Str, sMonth3 As String
-        Dim ind00, ind30, ind33 As Integer
-        Dim LastDL02Int As Integer
+        Dim ind00, ValueIndex, ind33 As Integer
 
         Dim iUnit As Integer
         Dim StartString As String
         Dim ToBeSavedFileName As String
         Dim DefaultFileName As String
-        Dim StartTimeStr, StartDateStr, EndTimeStr, EndDateStr As String
+        Dim StartTimeStr, EndDateStr, EndTimeStr, EndDayStr As String
         Dim StartTimeHH, StartTimeMM, StartTimeSS As String
         Dim EndTimeHH, EndTimeMM, EndTimeSS As String
-        Dim StartMonth As String
-        Dim StartDate2 As String
+        Dim EndMonthStr As String
+        Dim EndYearStr As String
 
         Try
             ReportContent = Me.txtResults.Text
             ' LastIndexOf returns -1 when the label is missing, giving -1 + 9 = 8, which fails the
             ' test below. A label at the very start of the text (9) is treated as missing too.
-            ind30 = ReportContent.LastIndexOf("End Date:") + 9
-            If ind30 > 9 Then
+            ValueIndex = ReportContent.LastIndexOf("End Date:") + 9
+            If ValueIndex > 9 Then
                 ' Reads two digits right after the colon, skips one separator, two more, skips
                 ' one, then four, e.g. "dd.mm.yyyy".
-                EndDateStr = ReportContent.Substring(ind30, 2)
-                StartMonth = ReportContent.Substring(ind30 + 3, 2)
-                StartDate2 = ReportContent.Substring(ind30 + 6, 4)
+                EndDayStr = ReportContent.Substring(ValueIndex, 2)
+                EndMonthStr = ReportContent.Substring(ValueIndex + 3, 2)
+                EndYearStr = ReportContent.Substring(ValueIndex + 6, 4)
                 ' A non-numeric month or text too short for the offsets throws here and is only
                 ' logged. The file name stays Nothing, so only "Report_" is suggested.
-                LastDL02Int = CInt(StartMonth)
-                StartMonth = Month3(LastDL02Int)
-                StartDateStr = EndDateStr & "_" & StartMonth & "_" & StartDate2
-                ind30 = ReportContent.LastIndexOf("End Time:") + 9
-                If ind30 > 9 Then
+                EndMonthStr = Month3(CInt(EndMonthStr))
+                EndDateStr = EndDayStr & "_" & EndMonthStr & "_" & EndYearStr
+                ValueIndex = ReportContent.LastIndexOf("End Time:") + 9
+                If ValueIndex > 9 Then
                     ' Time is read the same way as hh.mm.ss, and its parts are joined with
                     ' underscores for the file name.
-                    EndTimeHH = ReportContent.Substring(ind30, 2)
-                    EndTimeMM = ReportContent.Substring(ind30 + 3, 2)
-                    EndTimeSS = ReportContent.Substring(ind30 + 6, 2)
+                    EndTimeHH = ReportContent.Substring(ValueIndex, 2)
+                    EndTimeMM = ReportContent.Substring(ValueIndex + 3, 2)
+                    EndTimeSS = ReportContent.Substring(ValueIndex + 6, 2)
                     EndTimeStr = EndTimeHH & "_" & EndTimeMM & "_" & EndTimeSS
-                    DefaultFileName = StartDateStr & "_" & EndTimeStr
+                    DefaultFileName = EndDateStr & "_" & EndTimeStr
                 Else
                     'OK to miss end time on report
                 End If
