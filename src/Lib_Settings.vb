@@ -39,7 +39,7 @@ Public Class Lib_Settings
         ' No is the default button, so pressing Enter keeps the library open.
         msgResult = MessageBox.Show( _
         "Invalid Library File Structure " & ErrorString & _
-        Chr(13) & "Do you want to Exit from the Library?", _
+        ControlChars.Cr & "Do you want to Exit from the Library?", _
         "Attention!!!", MessageBoxButtons.YesNo, MessageBoxIcon.Error, MessageBoxDefaultButton.Button2)
 
         GrBoxLibraryParameters.Visible = False
@@ -110,9 +110,7 @@ Public Class Lib_Settings
         Catch ex As Exception
 
             FileClose(i_FL)
-            Dim msg2 As String
-            msg2 = ex.Message
-            Select Case msg2
+            Select Case ex.Message
                 Case "Input past end of file."
 
                     If Invalid_Library_File_structure(i_FL, Param_Name) = System.Windows.Forms.DialogResult.Cancel Then
@@ -198,11 +196,9 @@ Public Class Lib_Settings
             Call Do_Units()
         Catch ex As Exception
             FileClose(F_Handle)
-            Dim msg2 As String
             ' Only the first 23 characters are compared, which is the full length of the
             ' end-of-file message.
-            msg2 = Strings.Left(ex.Message, 23)
-            Select Case msg2
+            Select Case Strings.Left(ex.Message, 23)
                 Case "Input past end of file."
                 Case "The process cannot acce"
 
@@ -223,17 +219,17 @@ Public Class Lib_Settings
     ''' makes every later key fail the name check.
     ''' </summary>
     Sub Read_file_from_library(ByVal iFL As Integer)
-        Dim resString1, resString2, resString3 As String
-        Dim resString4 As String
-        Dim resString5 As String
-        Dim resString6 As String
+        Dim sAutoTare, sFillingBy, sAutoCorrection As String
+        Dim sLazyFilling As String
+        Dim sOption As String
+        Dim sIMS As String
 
 
         GrBoxLibraryParameters.Visible = True
 
         If Not ReadLibraryString(iFL, "Fill_Name", txtLibName.Text) Then Exit Sub
 
-        If Not ReadLibraryString(iFL, "FillingBy", resString2) Then Exit Sub
+        If Not ReadLibraryString(iFL, "FillingBy", sFillingBy) Then Exit Sub
 
         If Not ReadLibraryString(iFL, "SetPoint_index", cbxSetPointIndex.Text) Then Exit Sub
 
@@ -247,11 +243,11 @@ Public Class Lib_Settings
 
         If Not ReadLibraryString(iFL, "Filling_Timeout_ms", txtFill_Timeout.Text) Then Exit Sub
 
-        If Not ReadLibraryString(iFL, "AutoCorrection", resString3) Then Exit Sub
+        If Not ReadLibraryString(iFL, "AutoCorrection", sAutoCorrection) Then Exit Sub
 
         If Not ReadLibraryString(iFL, "Averaging", txtBufferSize.Text) Then Exit Sub
 
-        If Not ReadLibraryString(iFL, "A_T_Activate", resString1) Then Exit Sub
+        If Not ReadLibraryString(iFL, "A_T_Activate", sAutoTare) Then Exit Sub
 
         If Not ReadLibraryString(iFL, "A_T_Lo", txtTareLoLimit.Text) Then Exit Sub
 
@@ -267,14 +263,14 @@ Public Class Lib_Settings
 
         If Not ReadLibraryString(iFL, "StabilizationTimeout_ms", txtStabilizationTimeout.Text) Then Exit Sub
 
-        If Not ReadLibraryString(iFL, "LazyFilling", resString4) Then Exit Sub
-        If Not ReadLibraryString(iFL, "iOption", resString5) Then Exit Sub
+        If Not ReadLibraryString(iFL, "LazyFilling", sLazyFilling) Then Exit Sub
+        If Not ReadLibraryString(iFL, "iOption", sOption) Then Exit Sub
 
         '----- Id Board
-        If Not ReadLibraryString(iFL, "IMS", resString6) Then Exit Sub
+        If Not ReadLibraryString(iFL, "IMS", sIMS) Then Exit Sub
 
         ' A value of "1" means filling by weight; any other value selects filling by time.
-        If resString2 = "1" Then
+        If sFillingBy = "1" Then
             _OptFillingBy_1.Checked = True
         Else
             _OptFillingBy_2.Checked = True
@@ -282,13 +278,13 @@ Public Class Lib_Settings
 
         ' CBool accepts "True", "False" or a number. Other text throws, and the selection
         ' handler's Catch hides the parameters and shows the error.
-        ChkAutoCorrection.Checked = CBool(resString3)
+        ChkAutoCorrection.Checked = CBool(sAutoCorrection)
 
-        ChkAutoTare.Checked = CBool(resString1)
+        ChkAutoTare.Checked = CBool(sAutoTare)
 
-        ChkLazyFillingActive.Checked = CBool(resString4)
+        ChkLazyFillingActive.Checked = CBool(sLazyFilling)
 
-        If CDbl(resString5) = 1 Then
+        If CDbl(sOption) = 1 Then
             _Option1_1.Checked = True
         Else
             _Option1_2.Checked = True
@@ -300,12 +296,10 @@ Public Class Lib_Settings
 
 
     Private Sub cbxSetPointIndex_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbxSetPointIndex.SelectedIndexChanged
-        Dim i As Integer
-        i = CInt(cbxSetPointIndex.Text)
-        Call ShowCurrentSetpoint(i)
+        Call ShowCurrentSetpoint(CInt(cbxSetPointIndex.Text))
     End Sub
 
-    Private Sub ShowCurrentSetpoint(ByVal x As Integer)
+    Private Sub ShowCurrentSetpoint(ByVal iSetpointIndex As Integer)
 
         txtSetpoint1.Visible = False
 
@@ -313,7 +307,7 @@ Public Class Lib_Settings
 
         txtSetpoint3.Visible = False
 
-        Select Case x
+        Select Case iSetpointIndex
             Case 1
                 txtSetpoint1.Visible = True
 
@@ -334,15 +328,15 @@ Public Class Lib_Settings
     ''' </summary>
     Private Sub Do_Units()
 
-        Dim UnitDsp2 As String
+        Dim sSetPointUnit As String
 
         If _OptFillingBy_2.Checked Then
-            UnitDsp2 = "ms"
+            sSetPointUnit = "ms"
         Else
-            UnitDsp2 = GlobalConsts.Unit_Text
+            sSetPointUnit = GlobalConsts.Unit_Text
         End If
 
-        LbLUnitSetPoint.Text = UnitDsp2
+        LbLUnitSetPoint.Text = sSetPointUnit
 
         LbLUnitSlowAmount.Text = "%"
         LbLUnitLoLim.Text = "%"
