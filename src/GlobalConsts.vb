@@ -156,8 +156,8 @@ Public Module GlobalConsts
         End Try
     End Sub
 
-    Public Sub Do_mm_button_Enabled(ByVal btn As NineRays.Win.Widgets.MultimediaButton, ByVal FT As Boolean)
-        If FT Then
+    Public Sub Do_mm_button_Enabled(ByVal btn As NineRays.Win.Widgets.MultimediaButton, ByVal bEnabled As Boolean)
+        If bEnabled Then
             btn.Enabled = True
             btn.ForeColor = Color.Black
             btn.FaceColor = Color.LightSteelBlue
@@ -243,7 +243,7 @@ Public Module GlobalConsts
     ''' </summary>
     Public Function GetWindowsDirectory(ByRef sBuffer As String, ByVal nSize As Integer) As Integer
         Dim sDir As String = Environment.GetFolderPath(Environment.SpecialFolder.Windows)
-        sBuffer = sDir & Chr(0) & Mid(sBuffer, sDir.Length + 2)
+        sBuffer = sDir & ControlChars.NullChar & Mid(sBuffer, sDir.Length + 2)
         Return sDir.Length
     End Function
 
