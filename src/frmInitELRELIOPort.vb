@@ -25,7 +25,7 @@ Public Class frmInitELRELIOPort
     'This function uses the ClassInfo file to enumerate the classes.
     Sub GetPorts2()
         Dim Connected As Boolean = False
-        Dim Ret As UInt32 = Convert.ToUInt32(0)
+        Dim ClassIndex As UInt32 = 0
         Dim ClassList As StringBuilder
         Dim ClassDescription As StringBuilder
         Dim LastResult As Int32
@@ -34,8 +34,8 @@ Public Class frmInitELRELIOPort
 
         ClassList = New StringBuilder("")
         ClassDescription = New StringBuilder("")
-        Ret = Convert.ToUInt32(23)
-        LastResult = DevClasses.ClassInfo.EnumerateClasses(Ret, ClassList, _
+        ClassIndex = 23
+        LastResult = DevClasses.ClassInfo.EnumerateClasses(ClassIndex, ClassList, _
                     ClassDescription, Connected)
 
         If LastResult = 37 Then
@@ -334,9 +334,9 @@ Public Class frmInitELRELIOPort
             Port_LIST.Items.Add("USB Serial Port (COM135)")
         End If
 
-        Dim s As String = ""
+        Dim PortString As String = ""
         Dim is_found_Flag As Int32
-        Dim leg As Int32
+        Dim PointerPos As Int32
         Dim i As Int32
 
 ' RemoveAt shifts the items after it while the For bound stays fixed. So after each removal the
@@ -344,9 +344,9 @@ Public Class frmInitELRELIOPort
 ReScan:
         is_found_Flag = 0
         For i = 0 To Port_LIST.Items.Count - 1
-            s = Convert.ToString(Port_LIST.Items(i))
-            leg = s.IndexOf("(COM")
-            If leg = -1 Then
+            PortString = Convert.ToString(Port_LIST.Items(i))
+            PointerPos = PortString.IndexOf("(COM")
+            If PointerPos = -1 Then
                 Port_LIST.Items.RemoveAt(i)
                 is_found_Flag = is_found_Flag + 1
                 Exit For
@@ -491,13 +491,13 @@ ReScan:
     Public Function Get_Port_NumberFromFile() As Int32
         Dim Port_Number As Int32 = 1
         Dim Last_ELRELIO_WIM_PortName As String
-        Dim sLast_LCI_WIM_PortNumberInit As String
+        Dim sLast_LCI_WIM_PortNameInit As String
         Dim FileHandle As Int32
         Dim Last_ELRELIO_WIM_PortNumber_Found As Boolean
-        Dim cLastPortConfig_txt As String = System.IO.Path.Combine("..", "LastPortConfig.txt")
+        Dim LastPortConfig_Path As String = System.IO.Path.Combine("..", "LastPortConfig.txt")
 
 Open_LastPortConfig:
-        If System.IO.File.Exists(cLastPortConfig_txt) = False Then
+        If System.IO.File.Exists(LastPortConfig_Path) = False Then
             GoTo Set_LastPort_Config
         Else
             Try
@@ -507,7 +507,7 @@ Open_LastPortConfig:
                 ShowPorts(Connect_mode)
                 sShortPortNameLeftPart = sShortPortNameLeftPart
                 FileHandle = FreeFile()
-                FileOpen(FileHandle, cLastPortConfig_txt, OpenMode.Input)
+                FileOpen(FileHandle, LastPortConfig_Path, OpenMode.Input)
 
                 Dim i As Int32
                 Last_ELRELIO_WIM_PortNumber_Found = False
@@ -515,7 +515,7 @@ Open_LastPortConfig:
                 LineStr = LineInput(FileHandle)
                 If LineStr <> "LastPortsConfigELRELIO-WIM" Then
                     FileClose(FileHandle)
-                    System.IO.File.Delete(cLastPortConfig_txt)
+                    System.IO.File.Delete(LastPortConfig_Path)
                     GoTo Open_LastPortConfig
                 End If
 
@@ -524,11 +524,11 @@ Open_LastPortConfig:
                 '*************************************************
 
                 LineStr = LineInput(FileHandle)
-                sLast_LCI_WIM_PortNumberInit = LineStr
+                sLast_LCI_WIM_PortNameInit = LineStr
                 LineStr = LineInput(FileHandle)
                 If LineStr <> "EndLastPortsNumberConfig" Then
                     FileClose(FileHandle)
-                    System.IO.File.Delete(cLastPortConfig_txt)
+                    System.IO.File.Delete(LastPortConfig_Path)
                     GoTo Open_LastPortConfig
 
                 End If
@@ -539,7 +539,7 @@ Open_LastPortConfig:
                 RS485StartBaudrate = LineInput(FileHandle)
                 If RS485StartBaudrate.IndexOf("RS485StartBaudrate:") < 0 Then
                     FileClose(FileHandle)
-                    System.IO.File.Delete(cLastPortConfig_txt)
+                    System.IO.File.Delete(LastPortConfig_Path)
                     GoTo Open_LastPortConfig
 
                 End If
@@ -547,10 +547,10 @@ Open_LastPortConfig:
                 FileClose(FileHandle)
                 Dim Temp_LastLCI_WIM_PortNumberInit As Int32
                 Temp_LastLCI_WIM_PortNumberInit = _
-                           GetPortNumber_From_Name(sLast_LCI_WIM_PortNumberInit)
+                           GetPortNumber_From_Name(sLast_LCI_WIM_PortNameInit)
 
                 If Temp_LastLCI_WIM_PortNumberInit = -1 Then
-                    System.IO.File.Delete(cLastPortConfig_txt)
+                    System.IO.File.Delete(LastPortConfig_Path)
                     GoTo Open_LastPortConfig
                 End If
                 Dim Temp_LastLCI_WIM_PortNumber As Int32
@@ -583,16 +583,16 @@ Open_LastPortConfig:
                             End If
                         End If
 
-                        Dim i_RS485StartBaudrate As Int32 = RS485StartBaudrate.IndexOf(":")
+                        Dim ColonPos As Int32 = RS485StartBaudrate.IndexOf(":")
                         If sShortPortName.IndexOf(cPC_PortSCI) >= 0 Then
 
                             ' The baud rate from the file is capped at 115200:
                             ' "RS485StartBaudrate:57600" gives 57600, ":230400" gives 115200. A
                             ' missing colon or a non-number gives 115200.
                             Try
-                                If i_RS485StartBaudrate > 0 Then
+                                If ColonPos > 0 Then
                                     iBaudRateCur = _
-                                        Convert.ToInt32(RS485StartBaudrate.Substring(i_RS485StartBaudrate + 1))
+                                        Convert.ToInt32(RS485StartBaudrate.Substring(ColonPos + 1))
                                     If iBaudRateCur > 115200 Then
                                         iBaudRateCur = 115200
                                     End If
@@ -607,8 +607,7 @@ Open_LastPortConfig:
                         ' cExit_For and cClose_Port_File end the search, and cCaseSerialPortAddr0
                         ' jumps past the RS232 hide step. cDo_Select_port_Dialog clears both
                         ' selection flags so the waits at Set_LastPort_Config start fresh.
-                        Dim ret As Int32 = Scan_RS_485_Address()
-                        Select Case ret
+                        Select Case Scan_RS_485_Address()
 
                             Case cExit_For, cClose_Port_File
                                 Exit For
@@ -640,7 +639,7 @@ Address0:
                 If TypeOf ex Is System.IO.EndOfStreamException Then
                     iBaudRateCur = iBaudRateCur
                     sShortPortName_defined_Flag = False
-                    DeleteFile(cLastPortConfig_txt)
+                    DeleteFile(LastPortConfig_Path)
                     GoTo Open_LastPortConfig
 
                 Else
@@ -696,7 +695,7 @@ Address0:
             ' The stored port is not present now. The flag makes this message appear only once,
             ' and the baud rate returns to 115200 before selection.
             If Not (Last_ELRELIO_WIM_port_Not_Exists) Then
-                Port_Number = GetPortNumber_From_Name(sLast_LCI_WIM_PortNumberInit)
+                Port_Number = GetPortNumber_From_Name(sLast_LCI_WIM_PortNameInit)
                 System.Windows.Forms.MessageBox.Show("Last ELRELIO-WIM port " & Port_Number & " does not exist.", "Attention!!!", _
                                 MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Last_ELRELIO_WIM_port_Not_Exists = True
@@ -798,7 +797,7 @@ ReConnect_USB_2:
     ''' missing, so the next read fails the layout check and deletes the file.
     ''' </summary>
     Public Sub Save_LastPort_Config(ByVal PortNumber As Int32)
-        Dim FileHandle, i, PortNumber_p As Int32
+        Dim FileHandle, i, LastPort_Number As Int32
         Dim LastPort_Name As String
         FileHandle = FreeFile()
 
@@ -811,8 +810,8 @@ ReConnect_USB_2:
         PrintLine(FileHandle, "LastPortsConfigELRELIO-WIM")
         For i = 0 To Port_LIST.Items.Count - 1
             LastPort_Name = Convert.ToString(Port_LIST.Items(i))
-            PortNumber_p = GetPortNumber_From_Name(LastPort_Name)
-            If PortNumber_p = PortNumber Then
+            LastPort_Number = GetPortNumber_From_Name(LastPort_Name)
+            If LastPort_Number = PortNumber Then
                 PrintLine(FileHandle, LastPort_Name)
                 Exit For
             End If
@@ -1017,36 +1016,36 @@ ReConnect_USB_2:
         Dim Port_Found As Boolean = True
         Dim PointerPos As Int32
         Dim Port_Number As Int32 = 1
-        Dim BTPortPos As Int32
+        Dim MatchPos As Int32
         Dim SourceCode As String
-        BTPortPos = DevMan_PortName.IndexOf("BT Port")
-        If BTPortPos >= 0 Then
+        MatchPos = DevMan_PortName.IndexOf("BT Port")
+        If MatchPos >= 0 Then
             Return False
         End If
 
-        BTPortPos = DevMan_PortName.IndexOf("HUAWEI Mobile Connect")
-        If BTPortPos >= 0 Then
+        MatchPos = DevMan_PortName.IndexOf("HUAWEI Mobile Connect")
+        If MatchPos >= 0 Then
             Return False
         End If
 
-        BTPortPos = DevMan_PortName.IndexOf("Nokia")
-        If BTPortPos >= 0 Then
+        MatchPos = DevMan_PortName.IndexOf("Nokia")
+        If MatchPos >= 0 Then
             Return False
         End If
-        BTPortPos = DevMan_PortName.IndexOf("ECP Printer Port")
-        If BTPortPos >= 0 Then
+        MatchPos = DevMan_PortName.IndexOf("ECP Printer Port")
+        If MatchPos >= 0 Then
             Return False
         End If
-        BTPortPos = DevMan_PortName.IndexOf("LPT")
-        If BTPortPos >= 0 Then
+        MatchPos = DevMan_PortName.IndexOf("LPT")
+        If MatchPos >= 0 Then
             Return False
         End If
-        BTPortPos = DevMan_PortName.IndexOf("Bluetooth")
-        If BTPortPos >= 0 Then
+        MatchPos = DevMan_PortName.IndexOf("Bluetooth")
+        If MatchPos >= 0 Then
             Return False
         End If
-        BTPortPos = DevMan_PortName.IndexOf("(COM")
-        If BTPortPos < 0 Then
+        MatchPos = DevMan_PortName.IndexOf("(COM")
+        If MatchPos < 0 Then
             Return False
         End If
         Port_Number = GetPortNumber_From_Name(DevMan_PortName)
@@ -1062,24 +1061,24 @@ ReConnect_USB_2:
 
 
         ' Checks run in this order and the first match wins.
-        BTPortPos = DevMan_PortName.IndexOf("USB TO serial Comm Port")
-        If BTPortPos >= 0 Then
+        MatchPos = DevMan_PortName.IndexOf("USB TO serial Comm Port")
+        If MatchPos >= 0 Then
             PC_PortUSB_or_SCI(Port_Number) = cPC_PortUSB
             sShortPortNameLeftPart = "USB2SCI port COM"
             PC_PortName(Port_Number) = sShortPortNameLeftPart & Port_Number.ToString()
             Return True
         End If
 
-        BTPortPos = DevMan_PortName.IndexOf("USB Serial Port ")
-        If BTPortPos >= 0 Then
+        MatchPos = DevMan_PortName.IndexOf("USB Serial Port ")
+        If MatchPos >= 0 Then
             PC_PortUSB_or_SCI(Port_Number) = cPC_PortUSB
             sShortPortNameLeftPart = "USB port COM"
             PC_PortName(Port_Number) = sShortPortNameLeftPart & Port_Number.ToString()
             Return True
         End If
 
-        BTPortPos = DevMan_PortName.IndexOf("Communications P")
-        If BTPortPos >= 0 Then
+        MatchPos = DevMan_PortName.IndexOf("Communications P")
+        If MatchPos >= 0 Then
             PC_PortUSB_or_SCI(Port_Number) = cPC_PortSCI
             sShortPortNameLeftPart = "SCI port COM"
             PC_PortName(Port_Number) = sShortPortNameLeftPart & Port_Number.ToString()
@@ -1087,8 +1086,8 @@ ReConnect_USB_2:
 
             Return True
         End If
-        BTPortPos = DevMan_PortName.IndexOf("Prolific USB-to-")
-        If BTPortPos >= 0 Then
+        MatchPos = DevMan_PortName.IndexOf("Prolific USB-to-")
+        If MatchPos >= 0 Then
             PC_PortUSB_or_SCI(Port_Number) = cPC_PortUSB
             sShortPortNameLeftPart = "USB port COM"
             PC_PortName(Port_Number) = sShortPortNameLeftPart & Port_Number.ToString()
@@ -1096,8 +1095,8 @@ ReConnect_USB_2:
         End If
 
 
-        BTPortPos = DevMan_PortName.IndexOf("USB232/422/485")
-        If BTPortPos >= 0 Then
+        MatchPos = DevMan_PortName.IndexOf("USB232/422/485")
+        If MatchPos >= 0 Then
             PC_PortUSB_or_SCI(Port_Number) = cPC_PortUSB
             sShortPortNameLeftPart = "USB2SCI port COM"
 
@@ -1123,44 +1122,44 @@ ReConnect_USB_2:
         Dim Port_Found As Boolean = True
         Dim PointerPos As Int32
         Dim Port_Number As Int32 = 1
-        Dim BTPortPos As Int32
+        Dim MatchPos As Int32
 
-        BTPortPos = DevMan_PortName.IndexOf("ECP Printer Port")
-        If BTPortPos >= 0 Then
+        MatchPos = DevMan_PortName.IndexOf("ECP Printer Port")
+        If MatchPos >= 0 Then
             Return False
         End If
 
-        BTPortPos = DevMan_PortName.IndexOf("Bluetooth")
-        If BTPortPos >= 0 Then
+        MatchPos = DevMan_PortName.IndexOf("Bluetooth")
+        If MatchPos >= 0 Then
             Return False
         End If
         Port_Number = GetPortNumber_From_Name(DevMan_PortName)
 
-        BTPortPos = DevMan_PortName.IndexOf("USB TO serial Comm Port")
-        If BTPortPos >= 0 Then
+        MatchPos = DevMan_PortName.IndexOf("USB TO serial Comm Port")
+        If MatchPos >= 0 Then
             PC_PortUSB_or_SCI(Port_Number) = cPC_PortUSB
             sShortPortNameLeftPart = "USB2SCI port COM"
             PC_PortName(Port_Number) = sShortPortNameLeftPart & Port_Number.ToString()
             Return True
         End If
 
-        BTPortPos = DevMan_PortName.IndexOf("USB Serial Port ")
-        If BTPortPos >= 0 Then
+        MatchPos = DevMan_PortName.IndexOf("USB Serial Port ")
+        If MatchPos >= 0 Then
             PC_PortUSB_or_SCI(Port_Number) = cPC_PortUSB
             sShortPortNameLeftPart = "USB port COM"
             PC_PortName(Port_Number) = sShortPortNameLeftPart & Port_Number.ToString()
             Return True
         End If
 
-        BTPortPos = DevMan_PortName.IndexOf("Communications P")
-        If BTPortPos >= 0 Then
+        MatchPos = DevMan_PortName.IndexOf("Communications P")
+        If MatchPos >= 0 Then
             PC_PortUSB_or_SCI(Port_Number) = cPC_PortSCI
             sShortPortNameLeftPart = "SCI port COM"
             PC_PortName(Port_Number) = sShortPortNameLeftPart & Port_Number.ToString()
             Return True
         End If
-        BTPortPos = DevMan_PortName.IndexOf("Prolific USB-to-")
-        If BTPortPos >= 0 Then
+        MatchPos = DevMan_PortName.IndexOf("Prolific USB-to-")
+        If MatchPos >= 0 Then
             PC_PortUSB_or_SCI(Port_Number) = cPC_PortUSB
             sShortPortNameLeftPart = "USB port COM"
             PC_PortName(Port_Number) = sShortPortNameLeftPart & Port_Number.ToString()
@@ -1168,8 +1167,8 @@ ReConnect_USB_2:
         End If
 
 
-        BTPortPos = DevMan_PortName.IndexOf("USB232/422/485")
-        If BTPortPos >= 0 Then
+        MatchPos = DevMan_PortName.IndexOf("USB232/422/485")
+        If MatchPos >= 0 Then
             PC_PortUSB_or_SCI(Port_Number) = cPC_PortUSB
             sShortPortNameLeftPart = "USB2SCI port COM"
 
@@ -1187,7 +1186,7 @@ ReConnect_USB_2:
         'This function uses the DeviceInfo file to enumerate the devices and write
         'the device descriptions to the log file.
         Dim DeviceList As StringBuilder
-        Dim Ret As UInt32
+        Dim DeviceIndex As UInt32
         Dim DeviceInstance As Long
         Dim Connected As Boolean
         Dim LastResult As Int32
@@ -1196,15 +1195,15 @@ ReConnect_USB_2:
         DeviceList = New System.Text.StringBuilder("")
         DeviceInstance = 0
 
-        Ret = Convert.ToUInt32(DeviceInstance)
+        DeviceIndex = Convert.ToUInt32(DeviceInstance)
         LastResult = 0
         Add_to_LogFile("Ports:")
 
         Do While True
 
-            Ret = Convert.ToUInt32(DeviceInstance)
+            DeviceIndex = Convert.ToUInt32(DeviceInstance)
             LastResult = DeviceInfo.EnumerateDevices( _
-                                    Ret, _
+                                    DeviceIndex, _
                                     "Ports", _
                                     DeviceList _
                                 )
@@ -1233,7 +1232,7 @@ ReConnect_USB_2:
         'This function uses the DeviceInfo file to enumerate the devices and show
         'the port descriptions in the listbox.
         Dim DeviceList As StringBuilder
-        Dim Ret As UInt32
+        Dim DeviceIndex As UInt32
         Dim DeviceInstance As Long
         Dim Connected As Boolean
         Dim LastResult As Int32
@@ -1246,14 +1245,14 @@ ReConnect_USB_2:
         DeviceInstance = 0
 
         'Loop until every port description is added to the listbox.
-        Ret = Convert.ToUInt32(DeviceInstance)
+        DeviceIndex = Convert.ToUInt32(DeviceInstance)
         LastResult = 0
         Port_LIST.Items.Clear()
         Do While True
 
-            Ret = Convert.ToUInt32(DeviceInstance)
+            DeviceIndex = Convert.ToUInt32(DeviceInstance)
             LastResult = DeviceInfo.EnumerateDevices( _
-                                    Ret, _
+                                    DeviceIndex, _
                                     "Ports", _
                                     DeviceList _
                                 )
@@ -1343,7 +1342,7 @@ ReConnect_USB_2:
     ''' </summary>
     Function Scan_RS_485_Address() As Int32
         Dim AddressScanString As String
-        Dim iFirstRS485AddressCounter As Int32
+        Dim iAddressScanCounter As Int32
 
         ' The address form is created on first use and kept for later calls.
         If F_SEL_RS485Address Is Nothing Then
@@ -1358,7 +1357,7 @@ ReConnect_USB_2:
 
             TotalAddressNumberMax = 0 'Init
 
-            iFirstRS485AddressCounter = 1
+            iAddressScanCounter = 1
             Do
                 If F_SEL_RS485Address.btnStop.Enabled = False Then
                     SelectAddress_Flag = False
@@ -1385,9 +1384,9 @@ ReConnect_USB_2:
                 End If
 
                 Delay(100)
-                iFirstRS485AddressCounter = iFirstRS485AddressCounter + 1
+                iAddressScanCounter = iAddressScanCounter + 1
 
-            Loop While iFirstRS485AddressCounter <= 5
+            Loop While iAddressScanCounter <= 5
 
             If AddressScanString = "RS232adr0" Then
                 Return cExit_For
@@ -1435,11 +1434,9 @@ ReConnect_USB_2:
             End If
         End While
 
-        Dim LstbxRS485AddressAutoCount As Int32
         F_SEL_RS485Address.Do_ChkLstbxRS485AddressAuto()
 
-        LstbxRS485AddressAutoCount = F_SEL_RS485Address.LstbxRS485AddressAuto.Items.Count
-        F_SEL_RS485Address.LbLTotalAddressNumber.Text = LstbxRS485AddressAutoCount.ToString()
+        F_SEL_RS485Address.LbLTotalAddressNumber.Text = F_SEL_RS485Address.LstbxRS485AddressAuto.Items.Count.ToString()
 
         F_SEL_RS485Address.btnContinue.Enabled = True
 
