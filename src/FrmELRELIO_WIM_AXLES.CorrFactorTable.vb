@@ -198,7 +198,7 @@ SaveCheckSum:
             FileOpen(FileHandle_Save, sCheckSumFile, OpenMode.Output)
             FileClose(FileHandle_Save)
 
-            CheckSum = 0 : sTotalCheckSum = 0
+            CheckSum = 0 : iTotalCheckSum = 0
             FileOpen(File_Handle, "CorrectionFactorTable.txt", OpenMode.Output)
             PrintLine(File_Handle, "csCorrFactorTable_FileName()")      'the name of the configuration file (CorrectionFactorTable.txt)
             PrintLine(File_Handle, "Speed CorrFactor")                  'speed    correction factor
@@ -250,7 +250,7 @@ CheckCorrespondingFiless:
 
                 ''------------------------------------------------------------------------
                 'Open the file
-                CheckSum = 0 : sTotalCheckSum = 0
+                CheckSum = 0 : iTotalCheckSum = 0
                 FileOpen(File_Handle, "CorrectionFactorTable.txt", OpenMode.Input)
 
                 'the name of the configuration file (CorrectionFactorTable.txt)

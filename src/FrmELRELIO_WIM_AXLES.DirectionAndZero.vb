@@ -284,7 +284,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
     End Sub
 
     Private Sub FrmFENMETIX_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
-        Control_KeyUp(e)
+        Control_KeyDown(e)
     End Sub
 
     Private Sub ShowHideWeightByCtrl_W(ByVal e As System.Windows.Forms.KeyEventArgs)
@@ -432,21 +432,21 @@ LL:             ke = sWgt.IndexOf("e")
             ' A reading above twice txtAutoZeroMax counts as load; with a limit of 5 the threshold
             ' is 10. Each counter resets the other, so only consecutive readings count.
             If fWgt > 2 * CSng(txtAutoZeroMax.Text) Then
-                cSTGZ += 1
-                cSTLZ = 0
+                iLoadedCount += 1
+                iUnloadedCount = 0
 
                 ' Two loaded readings in a row raise the warning and lock the parameters group.
-                If cSTGZ >= 2 Then
+                If iLoadedCount >= 2 Then
                     lblErrMessage.Text = sWarning
                     lblErrMessage.Visible = True
                     GrParameters.Enabled = Not lblErrMessage.Visible
                     Timer_counter = 20
                 End If
             Else
-                cSTGZ = 0
-                cSTLZ += 1
+                iLoadedCount = 0
+                iUnloadedCount += 1
                 ' Ten unloaded readings in a row set the timer counter to 60.
-                If cSTLZ >= 10 Then
+                If iUnloadedCount >= 10 Then
                     Timer_counter = 60
                 End If
             End If

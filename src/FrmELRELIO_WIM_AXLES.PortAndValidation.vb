@@ -191,7 +191,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
     End Function
 
     ''' <summary>
-    ''' Clamped so Value never exceeds Maximum, which the ProgressBar setter rejects. The zast bar
+    ''' Clamped so Value never exceeds Maximum, which the ProgressBar setter rejects. The F_Splash bar
     ''' hides itself once it is full.
     ''' </summary>
     Private Sub Add_Step_Show_ProgrBar(ByVal add_x As Integer)
@@ -200,11 +200,11 @@ Partial Public Class FrmELRELIO_WIM_AXLES
         Else
             F_SEL_PRT.ProgressBar1.Value += add_x
         End If
-        If (zast.ProgressBar1.Value + add_x) > zast.ProgressBar1.Maximum Then
-            zast.ProgressBar1.Value = zast.ProgressBar1.Maximum
-            zast.ProgressBar1.Visible = False
+        If (F_Splash.ProgressBar1.Value + add_x) > F_Splash.ProgressBar1.Maximum Then
+            F_Splash.ProgressBar1.Value = F_Splash.ProgressBar1.Maximum
+            F_Splash.ProgressBar1.Visible = False
         Else
-            zast.ProgressBar1.Value += add_x
+            F_Splash.ProgressBar1.Value += add_x
         End If
     End Sub
 
@@ -378,7 +378,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
         End If
     End Function
 
-    Private Sub Control_KeyUp(ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub Control_KeyDown(ByVal e As System.Windows.Forms.KeyEventArgs)
         ' The shortcuts work only while the train button shows "Start".
         If btnStartEnd_Train.Text <> cStart_Train Then Exit Sub
 

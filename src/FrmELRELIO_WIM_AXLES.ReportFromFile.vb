@@ -389,11 +389,11 @@ End133:
             ' Each report opens a new window. The running counter c numbers the title, so the
             ' third report shows "[3]".
             FrmPrint_Report = New FrmPrintReport()
-            c += 1
+            iReportWindowCount += 1
             FrmPrint_Report.txtResults.Text = "Source File: " & AutoFileName & vbCrLf
             FrmPrint_Report.txtResults.Text += TxtResults_Text
 
-            FrmPrint_Report.Text = sTRAIN_REPORT & " [" & c & "]"
+            FrmPrint_Report.Text = sTRAIN_REPORT & " [" & iReportWindowCount & "]"
             FrmPrint_Report.Show()
 
             FrmPrint_Report.txtResults.SelectionStart = 0
@@ -580,7 +580,7 @@ End133:
 
     Private Function Is_number_of_Axle_Correct(ByVal TotalAxlesNumber As Int32) As Boolean
 
-        LocomotiveLastIndex = Get_CoboBoxParam(cbxLocomotiveNumberOfAxles)
+        LocomotiveNumberOfAxles = Get_CoboBoxParam(cbxLocomotiveNumberOfAxles)
         AxleNumberForOneWagon = Get_CoboBoxParam(cbxNumberOfAxlesPerWagon)
         NumberOfAxlesAfterWagons = Get_CoboBoxParam(cbxLastWagonNumberOfAxles)
 
@@ -590,7 +590,7 @@ End133:
         ' Axles left for the wagons after removing one locomotive and the last wagon. Example: 30
         ' total, locomotive 6, last wagon 4 gives 20. With 4 per wagon, 20 Mod 4 = 0, so 5 wagons
         ' is accepted.
-        Dim RemainNumberAfter1Locomotive As Int32 = TotalAxlesNumber - NumberOfAxlesAfterWagons - LocomotiveLastIndex
+        Dim RemainNumberAfter1Locomotive As Int32 = TotalAxlesNumber - NumberOfAxlesAfterWagons - LocomotiveNumberOfAxles
 
         If RemainNumberAfter1Locomotive > 1 Then
             ' The per-wagon count must be nonzero here. N/A maps to 0, and Integer Mod by 0 raises

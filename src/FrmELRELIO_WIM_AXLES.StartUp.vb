@@ -39,8 +39,8 @@ Partial Public Class FrmELRELIO_WIM_AXLES
 
         ContinueMode = True
         Me.Visible = False
-        zast.Show()
-        zast.Refresh()
+        F_Splash.Show()
+        F_Splash.Refresh()
         DecSym = Get_DecSymbol()
         ' Numbers are parsed and shown with '.' as the decimal point, so any other system setting
         ' stops the application here.
@@ -228,7 +228,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
 
 
         Me.Visible = True
-        zast.Hide()
+        F_Splash.Hide()
         F_SEL_PRT.Close()
         Me.Focus()
 

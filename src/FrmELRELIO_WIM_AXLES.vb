@@ -110,7 +110,7 @@ Partial Public Class FrmELRELIO_WIM_AXLES
     Private sLastWagonNumberOfAxlesBeforeCorrection As String
     Private sTrainIDBeforeCorrection As String
     Private AxleNumberForOneWagon As Integer
-    Private LocomotiveLastIndex As Integer
+    Private LocomotiveNumberOfAxles As Integer
     Private NumberOfAxlesAfterWagons As Integer
     Private TotalNumberOfAxles As Integer
     Private Const csAverageTrainSpeed As String = "Average train speed: "
@@ -192,8 +192,8 @@ Partial Public Class FrmELRELIO_WIM_AXLES
     Private Const csZeroPC_is As String = "Zero is "
     Private Const csZeroPC_Off As String = "Off"
     Private cSTGSR As Integer
-    Private cSTGZ As Integer
-    Private cSTLZ As Integer
+    Private iLoadedCount As Integer
+    Private iUnloadedCount As Integer
     Private sDirection As String
     Private sTranstortType As String
     Private TrainName As Left_RightControls

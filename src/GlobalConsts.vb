@@ -11,7 +11,7 @@ Public Module GlobalConsts
     Public MasterForm As FrmELRELIO_WIM_AXLES
     Public F_SEL_PRT As frmInitELRELIOPort
     Public F_SEL_RS485Address As FrmRS485Address
-    Public zast As FrmSplash
+    Public F_Splash As FrmSplash
     Public frm_CorrFactorTable As frmCorrFactorTable
     Public m_CommPort As COMport_DirectUSB
 #End Region
@@ -62,7 +62,7 @@ Public Module GlobalConsts
     Public sFileNameLog As String = "Train.Log"
     Public Appldir As String = CurDir()
     ' Counts the report windows opened, for their titles.
-    Public c As Integer = 0
+    Public iReportWindowCount As Integer = 0
     Public Const sAreUsureUwant2ExitFromLCW As String = "Are you sure you want to exit?"
 #End Region
 
@@ -74,7 +74,7 @@ Public Module GlobalConsts
     Public CFT_fCorrFact_CorFacTab(5) As Single
     Public fSpeed2WgtCorectionFactor As Single = 1
     Public ShowCorrectionTable_Flag As Boolean = False
-    Public sTotalCheckSum As Integer = 0
+    Public iTotalCheckSum As Integer = 0
 #End Region
 
 #Region " Set points and analog output (no screen of this program sets them) "
@@ -98,7 +98,7 @@ Public Module GlobalConsts
     Public Sub Main()
         Application.EnableVisualStyles()
         m_CommPort = New COMport_DirectUSB
-        zast = New FrmSplash
+        F_Splash = New FrmSplash
         F_SEL_PRT = New frmInitELRELIOPort
         MasterForm = New FrmELRELIO_WIM_AXLES
         Application.Run(MasterForm)
@@ -203,7 +203,7 @@ Public Module GlobalConsts
     ''' <summary>
     ''' The checksum of one line of a checked file: the sum of its character codes, each times its
     ''' position, so that a changed or moved character changes it. The line is also added to
-    ''' sFile and to sTotalCheckSum.
+    ''' sFile and to iTotalCheckSum.
     ''' </summary>
     Public Function GetLocalCheckSum(ByVal sFile As String, ByVal sLine As String) As Integer
         Dim i As Integer
@@ -212,7 +212,7 @@ Public Module GlobalConsts
             iSum = iSum + i * AscW(Mid(sLine, i, 1))
         Next
         File.AppendAllText(sFile, sLine & vbCrLf)
-        sTotalCheckSum = sTotalCheckSum + iSum
+        iTotalCheckSum = iTotalCheckSum + iSum
         Return iSum
     End Function
 

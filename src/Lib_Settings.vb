@@ -14,7 +14,7 @@ Public Class Lib_Settings
 
     End Sub
 
-    Private Sub AddItems2()
+    Private Sub AddLibraryFiles()
         Try
             Lst_bx_LibraryFiles.Items.Clear()
             Dim Flnm() As String
@@ -153,7 +153,7 @@ Public Class Lib_Settings
 
         Call Do_Units()
 
-        Call AddItems2()
+        Call AddLibraryFiles()
 
 
     End Sub

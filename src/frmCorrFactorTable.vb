@@ -142,7 +142,7 @@ Public Class frmCorrFactorTable
         Dim lCheckSum As Integer
 
         lCheckSum = 0
-        sTotalCheckSum = 0
+        iTotalCheckSum = 0
 
         FileNo = FreeFile()
 

@@ -109,7 +109,7 @@ Public Class frmInitELRELIOPort
     Const Selector_Board_canot_detect_automatically As Int32 = 1
     Const Selector_User_detects_manually As Int32 = 2
 
-    Private Sub Form1_Load( _
+    Private Sub frmInitELRELIOPort_Load( _
                 ByVal sender As System.Object, _
                 ByVal e As System.EventArgs _
             ) _

@@ -66,7 +66,7 @@ Public Class SettingsTests
     Public Sub DirectionSwitchesTheFactorAndAFactorOutOfRangeIsRefused()
         NewWorkDir()
         Dim frm As FrmELRELIO_WIM_AXLES = Started()
-        CallPrivate(frm, "Control_KeyUp", New KeyEventArgs(Keys.Control Or Keys.Shift Or Keys.I))
+        CallPrivate(frm, "Control_KeyDown", New KeyEventArgs(Keys.Control Or Keys.Shift Or Keys.I))
         Dim txtRTL As TextBox = GetPrivate(frm, "_txt_RTL_CorrectionFactor")
         Assert.True(txtRTL.Visible)
         txtRTL.Text = "150"
@@ -117,7 +117,7 @@ Public Class SettingsTests
         Dim s As String = lines(3) : lines(3) = lines(4) : lines(4) = s
         File.WriteAllLines(Path.Combine(sLib, "Swapped.Lbr"), lines)
 
-        CallPrivate(New FrmELRELIO_WIM_AXLES, "Control_KeyUp", New KeyEventArgs(Keys.Control Or Keys.X))
+        CallPrivate(New FrmELRELIO_WIM_AXLES, "Control_KeyDown", New KeyEventArgs(Keys.Control Or Keys.X))
         Dim f As Lib_Settings = Application.OpenForms.OfType(Of Lib_Settings)().Last()
         Dim lst As ListBox = GetPrivate(f, "_Lst_bx_LibraryFiles")
         lst.SelectedItem = "Sample.Lbr"

@@ -74,7 +74,7 @@ Public Module TestUtil
         iBaudRateCur = 115200
         SerialPortAddr0_FLag = True
         sShortPortName = "SCI port COM" & iPort
-        zast = New FrmSplash
+        F_Splash = New FrmSplash
         F_SEL_PRT = New frmInitELRELIOPort
         MasterForm = New FrmELRELIO_WIM_AXLES
         MasterForm.m_ELRELIOPort = iPort
